@@ -1,0 +1,71 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class selectcontr
+    Inherits System.Windows.Forms.Form
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: el Diseñador de Windows Forms necesita el siguiente procedimiento
+    'Se puede modificar usando el Diseñador de Windows Forms.  
+    'No lo modifique con el editor de código.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.chelscontr = New System.Windows.Forms.CheckedListBox
+        Me.btncancelar = New System.Windows.Forms.Button
+        Me.btnaceptar = New System.Windows.Forms.Button
+        Me.SuspendLayout()
+        '
+        'chelscontr
+        '
+        Me.chelscontr.CheckOnClick = True
+        Me.chelscontr.FormattingEnabled = True
+        Me.chelscontr.Location = New System.Drawing.Point(12, 12)
+        Me.chelscontr.Name = "chelscontr"
+        Me.chelscontr.Size = New System.Drawing.Size(144, 244)
+        Me.chelscontr.TabIndex = 5
+        '
+        'btncancelar
+        '
+        Me.btncancelar.Location = New System.Drawing.Point(93, 262)
+        Me.btncancelar.Name = "btncancelar"
+        Me.btncancelar.Size = New System.Drawing.Size(62, 23)
+        Me.btncancelar.TabIndex = 9
+        Me.btncancelar.Text = "Cancelar"
+        Me.btncancelar.UseVisualStyleBackColor = True
+        '
+        'btnaceptar
+        '
+        Me.btnaceptar.Location = New System.Drawing.Point(12, 262)
+        Me.btnaceptar.Name = "btnaceptar"
+        Me.btnaceptar.Size = New System.Drawing.Size(62, 23)
+        Me.btnaceptar.TabIndex = 8
+        Me.btnaceptar.Text = "Eliminar"
+        Me.btnaceptar.UseVisualStyleBackColor = True
+        '
+        'selectcontr
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(168, 290)
+        Me.Controls.Add(Me.btncancelar)
+        Me.Controls.Add(Me.btnaceptar)
+        Me.Controls.Add(Me.chelscontr)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.Name = "selectcontr"
+        Me.Text = "Contratos"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents chelscontr As System.Windows.Forms.CheckedListBox
+    Friend WithEvents btncancelar As System.Windows.Forms.Button
+    Friend WithEvents btnaceptar As System.Windows.Forms.Button
+End Class
