@@ -4,8 +4,9 @@ Imports System.Data
 Public Class JsonToDataTable
 
     ''' <summary>
-    ''' Makes one text column per distinct key in the objects after "items", then fills rows. Keys
-    ''' and values must not contain commas or colons, because fields are split on them.
+    ''' Makes one text column per key of the first object after "items", in key order, then fills
+    ''' one row per object. Every value is a JSON string, so fields are split only at a quote, comma,
+    ''' quote, and a field only at its first colon: values keep their commas and colons.
     ''' </summary>
     Public Function ConvertJsonToDataTable(jsonString As String) As DataTable
         Dim jsonTable As New DataTable()
@@ -32,14 +33,15 @@ Public Class JsonToDataTable
                 jSize = jsonString.IndexOf("items", jSize) + 1
             End If
 
+            If jsonString.IndexOf("{", jSize) < 0 Then Exit While
             jStartPosition = jsonString.IndexOf("{", jSize) + 1
             jEndPosition = jsonString.IndexOf("}", jStartPosition)
             ' Takes the text between the braces: "{"a":1}" at index 10 gives start 11 and end 16.
             strColumnName = jsonString.Substring(jStartPosition, jEndPosition - jStartPosition)
-            arrColumnName = strColumnName.Trim().Split(",".ToCharArray, StringSplitOptions.None)
+            arrColumnName = Text.RegularExpressions.Regex.Split(strColumnName.Trim(), """\s*,\s*""")
 
             For i As Int16 = 0 To arrColumnName.Length - 1
-                columnName = arrColumnName(i).Trim().Split(":")(0)
+                columnName = arrColumnName(i).Trim().Split(":")(0).Trim().Trim(""""c)
 
                 If Not ColumnsName.Contains(columnName) Then
                     ColumnsName.Add(columnName)
@@ -52,16 +54,18 @@ Public Class JsonToDataTable
         End While
 
         ' Find Rows dAta
+        If jsonTable.Columns.Count = 0 Then Return jsonTable
         jStartPosition = jsonString.IndexOf("[") + 1
         jEndPosition = jsonString.LastIndexOf("]")
         strJsonStringArray = jsonString.Substring(jStartPosition, jEndPosition - jStartPosition)
-        jsonStringArray = strJsonStringArray.Split(",")
+        jsonStringArray = Text.RegularExpressions.Regex.Split(strJsonStringArray, "\}\s*,\s*\{")
 
         For Each singleJsonString As String In jsonStringArray
-            arrSingleJsonStringArray = singleJsonString.Trim().Split(",")
+            arrSingleJsonStringArray = Text.RegularExpressions.Regex.Split(singleJsonString.Trim().TrimStart("{"c).TrimEnd("}"c), """\s*,\s*""")
             jRow = jsonTable.NewRow()
             For Each singleJsonPart As String In arrSingleJsonStringArray
-                singleJsonStringArray = singleJsonPart.Trim().Split(":")
+                singleJsonStringArray = singleJsonPart.Trim().Split(New Char() {":"c}, 2)
+
                 ' A name that matches no column makes the row assignment throw.
                 columnName = singleJsonStringArray(0).Trim().TrimStart(""""c).TrimEnd(""""c)
                 ' A part without a colon has no second element and throws.

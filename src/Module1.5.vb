@@ -370,6 +370,33 @@ Partial Module Module1
         Return resp
     End Function
 
+    ''' <summary>
+    ''' Reads a list from the service: GETs the method like ejecutarcomandows and turns the reply's
+    ''' "items" into a DataTable. An empty, failed or itemless reply gives an empty DataTable.
+    ''' </summary>
+    Function creardatatablews(method As String) As DataTable
+        Try
+            Dim HttpWReq As HttpWebRequest = HttpWebRequest.Create(urlbasews + consulta + method)
+            HttpWReq.Headers.Add("Authorization", "Basic <credentials>")
+            HttpWReq.AllowAutoRedirect = False
+            HttpWReq.Method = "GET"
+            HttpWReq.ContentType = "application/json"
+            Dim getResponse As HttpWebResponse = CType(HttpWReq.GetResponse(), HttpWebResponse)
+            Using newStream As Stream = getResponse.GetResponseStream
+                Using sr As StreamReader = New StreamReader(newStream, System.Text.Encoding.GetEncoding("utf-8"))
+                    Dim Mensaje = sr.ReadToEnd()
+                    If Mensaje.Contains("items") Then
+                        Return New JsonToDataTable().ConvertJsonToDataTable(Mensaje)
+                    End If
+                    escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error: No se encontraron datos")
+                End Using
+            End Using
+        Catch ex As Exception
+            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + ex.Message.ToString())
+        End Try
+        Return New DataTable
+    End Function
+
     Function ejecutarcomandows(method As String, Optional message As String = "view") As Boolean
         Dim flgpaso As Boolean = False
 

@@ -20,6 +20,7 @@ Partial Module Module1
 
     Sub Main()
         Form1.Show()
+        Application.Run(Form2)
     End Sub
 
     Public Function mostrarmensaje(btn As Button, mensaje As String, Optional segundos As Short = 5)
@@ -443,7 +444,7 @@ Partial Module Module1
         Dim count, i, j As Short
         Dim fila As Integer
         count = 0
-        For Each val In indxcampos
+        For Each val As Integer In indxcampos
             count = Math.Max(count, val)
         Next
         If dt2.Columns.Count = 0 Then

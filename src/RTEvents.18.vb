@@ -40,7 +40,7 @@ Partial Public Class RTEvents
                 If cbotrabajador.Text.Contains("-") Then
                     ' The enroll number is the text before the first "-". For example, "1024-Name"
                     ' gives "1024".
-                    sql = sql & "&enrollnumber=[codusu." & Left(cbotrabajador.Text, InStr(1, cbotrabajador.Text, "-") - 1)
+                    sql = sql & "&enrollnumber=[codusu." & Microsoft.VisualBasic.Left(cbotrabajador.Text, InStr(1, cbotrabajador.Text, "-") - 1)
                 Else
                     sql = sql & "&enrollnumber=[codusu.]"
                 End If

@@ -60,7 +60,7 @@ Partial Class RTEvents
         '
         'GroupBox1
         '
-        Me.GroupBox1.Controls.Add(Me.rdbformatoBeldatix)
+        Me.GroupBox1.Controls.Add(Me.rdbformatoLyz)
         Me.GroupBox1.Controls.Add(Me.rdbasist)
         Me.GroupBox1.Controls.Add(Me.rdbhextras)
         Me.GroupBox1.Location = New System.Drawing.Point(9, 7)
@@ -72,18 +72,18 @@ Partial Class RTEvents
         '
         'rdbformatoBeldatix
         '
-        Me.rdbformatoBeldatix.Appearance = System.Windows.Forms.Appearance.Button
-        Me.rdbformatoBeldatix.AutoSize = True
-        Me.rdbformatoBeldatix.BackColor = System.Drawing.Color.Wheat
-        Me.rdbformatoBeldatix.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.rdbformatoBeldatix.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.rdbformatoBeldatix.Location = New System.Drawing.Point(233, 21)
-        Me.rdbformatoBeldatix.Name = "rdbformatoBeldatix"
-        Me.rdbformatoBeldatix.Size = New System.Drawing.Size(130, 25)
-        Me.rdbformatoBeldatix.TabIndex = 1
-        Me.rdbformatoBeldatix.TabStop = True
-        Me.rdbformatoBeldatix.Text = "Asistencia Beldatix Lima"
-        Me.rdbformatoBeldatix.UseVisualStyleBackColor = False
+        Me.rdbformatoLyz.Appearance = System.Windows.Forms.Appearance.Button
+        Me.rdbformatoLyz.AutoSize = True
+        Me.rdbformatoLyz.BackColor = System.Drawing.Color.Wheat
+        Me.rdbformatoLyz.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.rdbformatoLyz.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.rdbformatoLyz.Location = New System.Drawing.Point(233, 21)
+        Me.rdbformatoLyz.Name = "rdbformatoBeldatix"
+        Me.rdbformatoLyz.Size = New System.Drawing.Size(130, 25)
+        Me.rdbformatoLyz.TabIndex = 1
+        Me.rdbformatoLyz.TabStop = True
+        Me.rdbformatoLyz.Text = "Asistencia Beldatix Lima"
+        Me.rdbformatoLyz.UseVisualStyleBackColor = False
         '
         'rdbasist
         '

@@ -1,4 +1,4 @@
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+﻿<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class RTEvents
     Inherits System.Windows.Forms.Form
 
@@ -55,21 +55,11 @@ Partial Public Class RTEvents
     Private Const REGISTER_FINGER_COUNT As Integer = 3
 
     ''' <summary>
-    ''' Jagged array: creating the outer array allocates no rows, and each inner array must be
-    ''' created separately before it is written.
-    ''' </summary>
-    Private RegTmps()() As Byte
-    ''' <summary>
     ''' Only IntPtr parameters, so no strings are marshalled and the A alias changes nothing for
     ''' this call. SendMessage is synchronous: it returns only after the target window procedure has
     ''' handled the message.
     ''' </summary>
     Public Declare Function SendMessage Lib "user32.dll" Alias "SendMessageA" (ByVal hwnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As Integer
-    ''' <summary>
-    ''' Private constant; any code that compares a window message id with it must use this exact
-    ''' value, so change all sides together.
-    ''' </summary>
-    Const MESSAGE_CAPTURED_OK As Integer = 1030
 #End Region
 
 End Class
