@@ -603,5 +603,65 @@ finlectura:
         End While
     End Sub
 
+    Private Sub bnFree_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bnFree.Click
+        discon_lector_usb()
+    End Sub
+
+    ''' <summary>
+    ''' Compares the last captured template with the base64 template in txthuellabin and shows the
+    ''' scanner's score.
+    ''' </summary>
+    Private Sub btMatch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btMatch.Click
+        Try
+            Dim plantilla As Byte() = zkfp2.Base64ToBlob(txthuellabin.Text)
+            Dim ret As Integer = zkfp2.DBMatch(mDBHandle, CapTmp, plantilla)
+            textRes.AppendText("Match score=" & ret & vbLf)
+        Catch ex As Exception
+            textRes.AppendText("Match fail: " & ex.Message & vbLf)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The capture thread's MESSAGE_CAPTURED_OK: shows the image and puts the template, as base64,
+    ''' into txthuellabin. While registering, three captures of the same finger are merged first.
+    ''' </summary>
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        If m.Msg <> MESSAGE_CAPTURED_OK Then
+            MyBase.WndProc(m)
+            Return
+        End If
+        Dim bmp As New Bitmap(mfpWidth, mfpHeight)
+        For y As Integer = 0 To mfpHeight - 1
+            For x As Integer = 0 To mfpWidth - 1
+                Dim g As Integer = FPBuffer(y * mfpWidth + x)
+                bmp.SetPixel(x, y, Color.FromArgb(g, g, g))
+            Next
+        Next
+        picFPImg.Image = bmp
+        picFPImg.Visible = True
+        If IsRegister Then
+            If RegisterCount > 0 AndAlso zkfp2.DBMatch(mDBHandle, CapTmp, RegTmps(RegisterCount - 1)) <= 0 Then
+                textRes.AppendText("Presione el mismo dedo " & REGISTER_FINGER_COUNT & " veces" & vbLf)
+                Return
+            End If
+            Array.Copy(CapTmp, RegTmps(RegisterCount), cbCapTmp)
+            RegisterCount += 1
+            If RegisterCount < REGISTER_FINGER_COUNT Then
+                textRes.AppendText("Presione el dedo " & (REGISTER_FINGER_COUNT - RegisterCount) & " vez/veces mas" & vbLf)
+                Return
+            End If
+            RegisterCount = 0
+            IsRegister = False
+            If zkfp2.DBMerge(mDBHandle, RegTmps(0), RegTmps(1), RegTmps(2), RegTmp, cbRegTmp) <> zkfp.ZKFP_ERR_OK Then
+                textRes.AppendText("Registro fallido" & vbLf)
+                Return
+            End If
+            txthuellabin.Text = zkfp2.BlobToBase64(RegTmp, cbRegTmp)
+            textRes.AppendText("Registro correcto" & vbLf)
+        Else
+            txthuellabin.Text = zkfp2.BlobToBase64(CapTmp, cbCapTmp)
+            textRes.AppendText("Huella capturada" & vbLf)
+        End If
+    End Sub
 
 End Class

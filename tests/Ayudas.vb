@@ -32,10 +32,9 @@ Public Module Ayudas
     Public Sub ResponderDialogos()
         Mensajes.Clear()
         BotonRespuesta = 0
-        If reloj Is Nothing Then
-            reloj = New Timer With {.Interval = 50}
-            reloj.Start()
-        End If
+        If reloj IsNot Nothing Then reloj.Dispose()
+        reloj = New Timer With {.Interval = 50}
+        reloj.Start()
     End Sub
 
     Private Sub reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles reloj.Tick
@@ -43,7 +42,7 @@ Public Module Ayudas
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                 Mensajes.Add(CStr(Campo(f, "msgbox_text")))
                 Dim botones As Button() = Campo(f, "buttons")
-                f.DialogResult = botones.Where(Function(b) b IsNot Nothing).ElementAt(BotonRespuesta).DialogResult
+                botones.Where(Function(b) b IsNot Nothing).ElementAt(BotonRespuesta).PerformClick()
             End If
         Next
     End Sub
@@ -51,5 +50,85 @@ Public Module Ayudas
     ''' <summary>The folder of the repository (tests run from tests/bin/Debug/net48).</summary>
     Public Function Repo() As String
         Return Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
+    End Function
+End Module
+
+''' <summary>
+''' The web-service stand-in (stubs/ws) on a free port of 127.0.0.1, with a new database, for all
+''' the tests; the program's urlbasews points at it.
+''' </summary>
+Public Class ServidorWs
+    Implements IDisposable
+
+    Public ReadOnly Url As String
+    Private ReadOnly proceso As Process
+    Private ReadOnly base As String = Path.Combine(Path.GetTempPath(), "veltavia-test-" & Guid.NewGuid().ToString("N") & ".db")
+
+    Public Sub New()
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim puerto As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Url = "http://127.0.0.1:" & puerto & "/ws/"
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(Repo(), "stubs", "ws", "bin", "Debug", "net48", "ws.exe") & """ " & puerto & " """ & base & """")
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        proceso = Process.Start(psi)
+        AddHandler proceso.OutputDataReceived, Sub(s, e) Diagnostics.Debug.WriteLine(e.Data)
+        proceso.BeginOutputReadLine()
+        For i As Integer = 1 To 100
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", puerto)
+                End Using
+                Exit For
+            Catch ex As Exception
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+        urlbasews = Url
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not proceso.HasExited Then proceso.Kill()
+        File.Delete(base)
+    End Sub
+End Class
+
+''' <summary>
+''' Base of the tests that use the program's windows: the stand-in's address in urlbasews, and the
+''' message boxes answered.
+''' </summary>
+<Collection("ui")>
+Public MustInherit Class PruebaUi
+    Protected ReadOnly ws As ServidorWs
+
+    Public Sub New(ByVal servidor As ServidorWs)
+        ws = servidor
+        urlbasews = servidor.Url
+        ResponderDialogos()
+    End Sub
+
+    ''' <summary>Runs the action inside a message loop started by the first tick of a timer.</summary>
+    Protected Shared Sub EnBucle(ByVal accion As Action)
+        Dim t As New Timer With {.Interval = 10}
+        Dim err As Exception = Nothing
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               Try
+                                   accion()
+                               Catch ex As Exception
+                                   err = ex
+                               End Try
+                           End Sub
+        t.Start()
+        Application.Run()
+        If err IsNot Nothing Then Throw New Exception(err.Message, err)
+    End Sub
+End Class
+
+''' <summary>The program's default instances (My.Forms of the program, not of the tests).</summary>
+Friend Module Formas
+    Friend Function Principal() As RTEvents
+        Return veltavia.My.MyProject.Forms.RTEvents
     End Function
 End Module

@@ -2,8 +2,12 @@
 ''' The shared pieces of Module1 that the jobs rest on: the service reply turned into a table, the
 ''' table comparison, the grid text check and the settings file.
 ''' </summary>
-<Collection("ui")>
 Public Class Module1Tests
+    Inherits PruebaUi
+
+    Public Sub New(ByVal servidor As ServidorWs)
+        MyBase.New(servidor)
+    End Sub
 
     <Fact>
     Public Sub ConvierteLaRespuestaEnFilasConSusComasYDosPuntos()
@@ -57,7 +61,6 @@ Public Class Module1Tests
     Public Sub LaConfiguracionSeGuardaCifradaYSeLeeDeVuelta()
         Dim ini = Path.Combine(Application.StartupPath, "configuracion.ini")
         Dim original = File.ReadAllText(ini)
-        ResponderDialogos()
         Try
             leerconexion()
             Assert.StartsWith("http://127.0.0.1:", urlbasews)

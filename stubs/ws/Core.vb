@@ -8,7 +8,8 @@
 '   AddMethod("areas.updar", Function(r) Wr(r, "UPDATE area SET nombre = @nom WHERE codarea = @codar"))
 ' Stored formats: dates yyyy-MM-dd, times HH:mm:ss, date-times yyyy-MM-dd HH:mm:ss. The SQL
 ' functions isodate(x), isotime(x), isodt(x) read the client's formats; tmin(x) gives the minutes
-' of the day of a time; strftime('%d/%m/%Y', col) gives the client's date back.
+' of the day of a time; lower(x) also folds accented letters; strftime('%d/%m/%Y', col) gives
+' the client's date back.
 
 Public Class Req
     Public Method As String = ""
@@ -155,7 +156,7 @@ Public Module Core
 
     Public Function WriteReply(status As String) As String
         Dim nl As String = Environment.NewLine
-        Return "{" & nl & """status"": """ & status & """," & nl & """message"": """ & If(status = "0", "ok", "error") & """," & nl & """items"": []" & nl & "}"
+        Return "{" & nl & """status"": """ & status & """," & nl & """message"": ""ok""," & nl & """items"": []" & nl & "}"
     End Function
 
     Public Function ReadReply(status As String, cols As List(Of String), rows As List(Of String())) As String
@@ -243,5 +244,16 @@ Public Class TMinFunction
         Dim d As DateTime? = ParseWhen(If(IsDBNull(args(0)), Nothing, Convert.ToString(args(0), CultureInfo.InvariantCulture)))
         If d Is Nothing Then Return DBNull.Value
         Return CLng(d.Value.Hour * 60 + d.Value.Minute)
+    End Function
+End Class
+
+' SQL function lower(x), replacing SQLite's ASCII-only one so that names with accents and Ñ
+' compare case-insensitively.
+<SqliteFunction(Name:="lower", Arguments:=1, FuncType:=FunctionType.Scalar)>
+Public Class LowerFunction
+    Inherits SqliteFunction
+    Public Overrides Function Invoke(args As Object()) As Object
+        If IsDBNull(args(0)) Then Return DBNull.Value
+        Return Convert.ToString(args(0), CultureInfo.InvariantCulture).ToLowerInvariant()
     End Function
 End Class

@@ -53,8 +53,8 @@ WHERE ((@val2 IS NULL AND p.codregimenpensionario > 1) OR p.codregimenpensionari
         AddMethod("tipcompensacion.lsttipcomp2", Function(r) Sel(r, "SELECT descripcion, idtipcompensacion FROM tipcompensacion ORDER BY idtipcompensacion"))
         AddMethod("tipconfig.lsttipconf", Function(r) Sel(r, "SELECT descripcion, codtipconfig FROM tipconfig ORDER BY codtipconfig"))
         AddMethod("tipcontrato.lsttipcontr", Function(r) Sel(r, "SELECT descripcion, '0' AS val FROM tipcontrato ORDER BY codtipcontrato"))
-        ' val1 is the checked descriptions as a'b','c (outer quotes stripped by the client).
-        AddMethod("tipcontrato.deltipct", Function(r) Wr(r, "DELETE FROM tipcontrato WHERE instr(',''' || @val1 || ''',', ',''' || descripcion || ''',') > 0"))
+        ' val1 is the checked descriptions as a','b' (the client strips the first quote only).
+        AddMethod("tipcontrato.deltipct", Function(r) Wr(r, "DELETE FROM tipcontrato WHERE instr(',''' || trim(@val1, '''') || ''',', ',''' || descripcion || ''',') > 0"))
         AddMethod("tipjornada.lisnomtipjor", Function(r) Sel(r, "SELECT nombre FROM tipjornada ORDER BY codtipjornada"))
         AddMethod("tipojornada.lstxnombre", Function(r) Sel(r, "SELECT codtipjornada FROM tipjornada WHERE nombre = @val1"))
 
@@ -95,7 +95,7 @@ WHERE ((@val2 IS NULL AND p.codregimenpensionario > 1) OR p.codregimenpensionari
         AddMethod("cargos.delcargo", Function(r) Wr(r, "DELETE FROM cargo WHERE codcargo = @val1"))
 
         ' sedes
-        AddMethod("sedes.listsed", Function(r) Sel(r, "SELECT s.codsede, s.nombre AS Sede, COALESCE((SELECT group_concat(m.nombre, ', ') FROM marcadorxsede x JOIN marcador m ON m.idmarcador = x.idmarcador WHERE x.codsede = s.codsede), '') AS ""Lector asociado"" FROM sede s ORDER BY s.codsede"))
+        AddMethod("sedes.listsed", Function(r) Sel(r, "SELECT s.codsede, s.nombre AS Sede, COALESCE((SELECT group_concat(m.nombre, ' / ') FROM marcadorxsede x JOIN marcador m ON m.idmarcador = x.idmarcador WHERE x.codsede = s.codsede), '') AS ""Lector asociado"" FROM sede s ORDER BY s.codsede"))
         ' val1 [sede.NAME with val2 [likearg] = that name (exact, case-insensitive); [nullarg] = all.
         AddMethod("sedes.lstsedes", Function(r) Sel(r, "SELECT nombre AS sede, codsede FROM sede WHERE @val1 IS NULL OR lower(nombre) = lower(@val1) ORDER BY nombre"))
         AddMethod("sedes.ultcodsede", Function(r) Sel(r, "SELECT MAX(codsede) AS codsede FROM sede"))
@@ -106,8 +106,8 @@ WHERE ((@val2 IS NULL AND p.codregimenpensionario > 1) OR p.codregimenpensionari
 
         ' marcadores (clocks), marcadorxsede, marcadorxjornada
         AddMethod("marcadores.lstmarcador", Function(r) Sel(r, "SELECT nombre, idmarcador, ip, puerto, tipo FROM marcador ORDER BY idmarcador"))
-        ' val1 is the clock names as A','B (outer quotes stripped by the client).
-        AddMethod("marcadores.listar", Function(r) Sel(r, "SELECT nombre, idmarcador, ip, puerto, tipo FROM marcador WHERE instr(',''' || @val1 || ''',', ',''' || nombre || ''',') > 0 ORDER BY idmarcador"))
+        ' val1 is the clock names as A','B (the client strips the outer quotes).
+        AddMethod("marcadores.listar", Function(r) Sel(r, "SELECT nombre, idmarcador, ip, puerto, tipo FROM marcador WHERE instr(',''' || trim(@val1, '''') || ''',', ',''' || nombre || ''',') > 0 ORDER BY idmarcador"))
         ' val1=0: (nombre, idmarcador) of every clock; val1=CODUSU: (nombre, val) with the worker's links.
         AddMethod("marcadores.lsttrabxmarc", Function(r)
                                                   If r.Raw("val1") = "0" Then Return Sel(r, "SELECT nombre, idmarcador FROM marcador ORDER BY idmarcador")

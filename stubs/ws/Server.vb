@@ -20,6 +20,7 @@ Public Module Server
         SqliteFunction.RegisterFunction(GetType(IsoTimeFunction))
         SqliteFunction.RegisterFunction(GetType(IsoDtFunction))
         SqliteFunction.RegisterFunction(GetType(TMinFunction))
+        SqliteFunction.RegisterFunction(GetType(LowerFunction))
         Db = New SqliteConnection("Data Source=" & args(1) & ";Version=3")
         Db.Open()
         Schema.CreateAndSeed()
