@@ -23,10 +23,13 @@ Public Module Ayudas
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Reads a field of an object by name, private ones too.</summary>
+    ''' <summary>Reads a field of an object by name, private ones too (a WithEvents control is a property).</summary>
     Public Function Campo(ByVal obj As Object, ByVal nombre As String) As Object
-        Return obj.GetType().GetField(nombre, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(obj)
+        Dim f As FieldInfo = obj.GetType().GetField(nombre, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+        If f IsNot Nothing Then Return f.GetValue(obj)
+        Return obj.GetType().GetProperty(nombre, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(obj)
     End Function
+
 
     ''' <summary>From now on, every message box is answered and its text kept in Mensajes.</summary>
     Public Sub ResponderDialogos()
@@ -86,6 +89,8 @@ Public Class ServidorWs
             End Try
         Next
         urlbasews = Url
+        ' The program reads the address again from its settings file (leerconexion).
+        mINI.IniWrite(Path.Combine(Application.StartupPath, "configuracion.ini"), "Conexion", "Webservice", Url)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
