@@ -223,6 +223,7 @@ Partial Module Module1
             Return 0
         End If
 
+        dgView.DataSource = Nothing
         dgView.Columns.Clear()
         dgView.DataSource = dt2
 
