@@ -108,13 +108,13 @@ Partial Public Class RTEvents
         If DataGridView1.Columns.Contains("Eps") Then
             DataGridView1.Columns.Item("Eps").ReadOnly = True
         End If
-        If DataGridView1.Columns.Contains("Regn.Salud") Then
+        If DataGridView1.Columns.Contains("Aport.Reg.Pensionario") Then
             DataGridView1.Columns.Item("Aport.Reg.Pensionario").ReadOnly = True
         End If
-        If DataGridView1.Columns.Contains("Regn.Salud") Then
+        If DataGridView1.Columns.Contains("Aport.Salud") Then
             DataGridView1.Columns.Item("Aport.Salud").ReadOnly = True
         End If
-        If DataGridView1.Columns.Contains("Regn.Salud") Then
+        If DataGridView1.Columns.Contains("Aport.Eps") Then
             DataGridView1.Columns.Item("Aport.Eps").ReadOnly = True
         End If
         If DataGridView1.Rows.Count > 0 Then
@@ -200,15 +200,17 @@ Partial Public Class RTEvents
             Exit Sub
         End If
         Dim cad As String
-        cad = "&val1=" & DataGridView1.CurrentRow.Cells.Item("descripcion").Value.ToString
-        ' A zero in a code or rate cell is sent as the null marker instead of 0.
-        cad = cad & "&val2=" & IIf(DataGridView1.CurrentRow.Cells.Item("TipPanilla").Value = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("TipPanilla").Value.ToString)
-        cad = cad & "&val3=" & IIf(DataGridView1.CurrentRow.Cells.Item("RegmPensio").Value = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("RegmPensio").Value.ToString)
-        cad = cad & "&val4=" & IIf(DataGridView1.CurrentRow.Cells.Item("RegimenSalud").Value = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("RegimenSalud").Value.ToString)
-        cad = cad & "&val5=" & IIf(DataGridView1.CurrentRow.Cells.Item("EPS").Value = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("EPS").Value.ToString)
-        cad = cad & "&val6=" & IIf(DataGridView1.CurrentRow.Cells.Item("Aport.Reg.Pensionario").Value = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("Aport.Reg.Pensionario").Value.ToString)
-        cad = cad & "&val7=" & IIf(DataGridView1.CurrentRow.Cells.Item("Aport.Salud").Value = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("Aport.Salud").Value.ToString)
-        cad = cad & "&val8=" & IIf(DataGridView1.CurrentRow.Cells.Item("Aport.Eps").Value = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("Aport.Eps").Value.ToString)
+        cad = "contratos.updcont&val1=" & DataGridView1.CurrentRow.Cells.Item("descripcion").Value.ToString
+        ' A zero or empty code or rate cell is sent as the null marker instead of 0.
+        cad = cad & "&val2=" & IIf(Val(DataGridView1.CurrentRow.Cells.Item("codtipplanilla").Value) = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("codtipplanilla").Value.ToString)
+        cad = cad & "&val3=" & IIf(Val(DataGridView1.CurrentRow.Cells.Item("codregimenpensionario").Value) = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("codregimenpensionario").Value.ToString)
+        cad = cad & "&val4=" & IIf(Val(DataGridView1.CurrentRow.Cells.Item("codregimensegsalud").Value) = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("codregimensegsalud").Value.ToString)
+        cad = cad & "&val5=" & IIf(Val(DataGridView1.CurrentRow.Cells.Item("codeps").Value) = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("codeps").Value.ToString)
+        cad = cad & "&val6=" & IIf(Val(DataGridView1.CurrentRow.Cells.Item("Aport.Reg.Pensionario").Value) = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("Aport.Reg.Pensionario").Value.ToString)
+        cad = cad & "&val7=" & IIf(Val(DataGridView1.CurrentRow.Cells.Item("Aport.Salud").Value) = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("Aport.Salud").Value.ToString)
+        cad = cad & "&val8=" & IIf(Val(DataGridView1.CurrentRow.Cells.Item("Aport.Eps").Value) = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("Aport.Eps").Value.ToString)
+        cad = cad & "&val9=" & DataGridView1.CurrentRow.Cells.Item("codcontrato").Value.ToString
+
 
         ejecutarcomandows(cad, "view")
         MsgBox("Datos guardados", MsgBoxStyle.Information, Title)

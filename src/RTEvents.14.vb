@@ -188,7 +188,7 @@ Partial Public Class RTEvents
                     If filtro.Length > 0 AndAlso filtro(0).ItemArray(6) <> "" Then
                         nmdiacierre.Value = Convert.ToInt32(filtro(0).ItemArray(6))
                     Else
-                        nmdiacierre.Value = 0
+                        nmdiacierre.Value = nmdiacierre.Minimum
                     End If
                     btnfcierre.Enabled = True
                     nmdiacierre.Enabled = True

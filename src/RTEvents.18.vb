@@ -88,8 +88,8 @@ Partial Public Class RTEvents
 
                 Dim cols As Short = 0
                 ' The year is padded to four digits so the yyyy/M/01 text always converts to the
-                ' first day of the chosen month.
-                Dim mes As Date = Convert.ToDateTime(txtaniohorartio.Value.ToString("0000") & "/" & CStr(cbomeshorario.SelectedIndex) & "/01")
+                ' first day of the chosen month ("Todos", index 13, takes December).
+                Dim mes As Date = Convert.ToDateTime(txtaniohorartio.Value.ToString("0000") & "/" & CStr(Math.Min(cbomeshorario.SelectedIndex, 12)) & "/01")
 
                 ' The first day of the next month minus one day gives the last day of this month,
                 ' which is the day count. For example, 2024/02/01 becomes 2024/03/01, then

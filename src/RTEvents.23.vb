@@ -47,13 +47,13 @@ Partial Public Class RTEvents
                 btnfcierre.Visible = True
                 nmdiacierre.Visible = True
                 ' The closing day is loaded only when a company with an ID above zero is selected.
-                ' It comes from column 6 of the company row, and an empty value sets 0.
+                ' It comes from column 6 of the company row, and an empty value sets the control's minimum.
                 If (cboempresa.SelectedValue Is Nothing) = False And cboempresa.SelectedValue > 0 Then
                     Dim dr As DataRow() = cboempresa.DataSource.Select("ID_Empresa ='" & cboempresa.SelectedValue & "'")
                     If dr.Length > 0 AndAlso dr(0).ItemArray(6) <> "" Then
                         nmdiacierre.Value = Convert.ToInt32(dr(0).ItemArray(6))
                     Else
-                        nmdiacierre.Value = 0
+                        nmdiacierre.Value = nmdiacierre.Minimum
                     End If
                     btnfcierre.Enabled = True
                     nmdiacierre.Enabled = True
@@ -78,7 +78,7 @@ Partial Public Class RTEvents
                     If dr.Length > 0 AndAlso dr(0).ItemArray(6) <> "" Then
                         nmdiacierre.Value = Convert.ToInt32(dr(0).ItemArray(6))
                     Else
-                        nmdiacierre.Value = 0
+                        nmdiacierre.Value = nmdiacierre.Minimum
                     End If
                     btnfcierre.Enabled = True
                     nmdiacierre.Enabled = True

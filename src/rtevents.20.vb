@@ -12,7 +12,7 @@ Partial Public Class RTEvents
 
         Dim varwhereglob As String = ""
 
-        ' SelectedIndex is used directly as the month number here and in the date code below.
+        ' SelectedIndex is used directly as the month number here; the date code below takes December for "Todos" (13).
         varwhereglob = "jornadaxusuario.lstjorxusu&val1=" & cbomeshorario.SelectedIndex.ToString & "&val2=" & txtaniohorartio.Value.ToString
 
         ' With nothing selected, or value 0, the bare bracketed field is sent with no value.
@@ -44,7 +44,7 @@ Partial Public Class RTEvents
         Dim drj() As DataRow
         Dim i As Short, k As Int32, q As Int32, fecjor As Date, descrj As String
         Dim diasdelmes As Int16
-        Dim fchmes As Date = Convert.ToDateTime(txtaniohorartio.Value.ToString("0000") & "/" & CStr(cbomeshorario.SelectedIndex) & "/" & "01")
+        Dim fchmes As Date = Convert.ToDateTime(txtaniohorartio.Value.ToString("0000") & "/" & CStr(Math.Min(cbomeshorario.SelectedIndex, 12)) & "/" & "01")
         Dim fchmes2 As Date = fchmes.AddMonths(1)
         ' Day before the next month's first day, e.g. February 2024 gives 29.
         diasdelmes = fchmes2.AddDays(-1).Day
