@@ -167,7 +167,8 @@ Partial Public Class RTEvents
 
                     'AFP DETALLE
                     fecha1 = datrarg.Rows(0)("finicio")
-                    fecha2 = datrarg.Rows(0)("fcese")
+                    ' An open-ended contract (no fcese) runs to today.
+                    fecha2 = IIf(datrarg.Rows(0)("fcese").ToString = "", Date.Today, datrarg.Rows(0)("fcese"))
 
                     ' One AFP detail per calendar year, e.g. finicio 15/03/2020 and fcese
                     ' 31/12/2021 insert 2020 and 2021. If fcese is earlier than finicio, nothing
@@ -189,7 +190,7 @@ Partial Public Class RTEvents
                     ' mid-month, e.g. 15/03/2024 to 10/05/2024 adds 01/03, 01/04 and 01/05.
                     fecha1 = New Date(fecha1.Year, fecha1.Month, 1)
 
-                    fecha2 = datrarg.Rows(0)("fcese")
+                    fecha2 = IIf(datrarg.Rows(0)("fcese").ToString = "", Date.Today, datrarg.Rows(0)("fcese"))
 
                     If DataGridView1.Rows(rowsel).Cells("Asig.Fam.").Value = True Then
                         Do Until fecha1 > fecha2

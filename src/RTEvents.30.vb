@@ -150,9 +150,9 @@ Partial Public Class RTEvents
                 row.DefaultCellStyle.BackColor = Color.Orange
                 row.Cells("Observaciones").Value = "| El contrato esta por vencer"
                 If Not row.Cells("Id Trabajador").Value Is Nothing AndAlso Not row.Cells("Id Trabajador").Value.ToString = "" Then
-                    ' Huella shows SI when reading huella_<id> returns any text, and NO when it
+                    ' Huella shows SI when reading <id> returns any text, and NO when it
                     ' returns nothing.
-                    If Len(leerhuellaws("huella_" & row.Cells("Id Trabajador").Value.ToString & "")) > 0 Then
+                    If Len(leerhuellaws(row.Cells("Id Trabajador").Value.ToString & "")) > 0 Then
                         row.Cells("Huella").Value = "SI"
                     Else
                         row.Cells("Huella").Value = "NO"

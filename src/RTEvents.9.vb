@@ -47,7 +47,7 @@ inicio:
                 Exit Sub
             End If
         Else
-            escribirhuellaws("huella_" & cod.ToString, UrlSafeBase64Encode(txthuellabin.Text))
+            escribirhuellaws(cod.ToString, UrlSafeBase64Encode(txthuellabin.Text))
         End If
 
         If rutafirma <> "" AndAlso File.Exists(rutafirma) Then

@@ -315,7 +315,8 @@ Public Class asignarcontrato
                 Exit Sub
             End If
             If rdbcontedit.Checked = True Then
-                txtcontrolvalid = "trabajadorxcontrato.valfecha&val1=" & codusuario & "&codtxc=[codtxc." & codtrabajadorxcontrato & "&val3=" & dtpfingreso.Value.ToString("dd/MM/yyyy") & "&val4=" & dtpfingreso.Value.ToString("dd/MM/yyyy")
+                txtcontrolvalid = "trabajadorxcontrato.valfecha&val1=" & codusuario & "&codtxc=[codtxc." & codtrabajadorxcontrato & "&val3=" & dtpfingreso.Value.ToString("dd/MM/yyyy") & "&val4=" & dtpfcese.Value.ToString("dd/MM/yyyy")
+
                 If creardatatablews(txtcontrolvalid).Rows.Count > 0 Then
                     MsgBox("Ya existe un contrato dentro del rango de fecha ", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Title)
                     ' campos is cleared on rejection so that no command built earlier is left on
@@ -390,10 +391,14 @@ Public Class asignarcontrato
                     valores = valores & "&val7=" & IIf(txtaporteessalud.Text = "", "[nullarg.", txtaporteessalud.Text)
                     valores = valores & "&val8=" & IIf(txtaporteeps.Text = "", "[nullarg.", txtaporteeps.Text)
 
-                    ejecutarcomandows("contratos.insetcontr" & valores, "Contrato agregado")
-                    ' The new template's code is read back as the latest contract code, so this
-                    ' must follow the insert directly.
-                    codcontr = creardatatablews("contratos.ultcodcont").Rows(0)("codcontrato").ToString
+                    ' For a worker not yet saved (no codusuario), the worker's own save inserts
+                    ' the template (RTEvents.9), so it is inserted here only for a saved worker.
+                    If codusuario <> "" Then
+                        ejecutarcomandows("contratos.insetcontr" & valores, "Contrato agregado")
+                        ' The new template's code is read back as the latest contract code, so
+                        ' this must follow the insert directly.
+                        codcontr = creardatatablews("contratos.ultcodcont").Rows(0)("codcontrato").ToString
+                    End If
                 Else
                     codcontr = cbocontrato.SelectedValue.ToString
                 End If

@@ -156,7 +156,7 @@ Public Class preview
         lblstdsfaltas.Text += " Asistencia: " + cantde.ToString
         lblstdsfaltas.Text += ", Falta: " + cantdias.ToString
         lblstdsfaltas.Text += ", Descanso: " + cantds.ToString
-        lblstdsfaltas.Text += ", No contabilizado: " + cantdes.ToString
+        lblstdsfaltas.Text += ", No contabilizado: " + cantnocont.ToString
         lblstdsfaltas.Text += ", Feriado: " + cantfer.ToString
         lblstdsfaltas.Text += ", Sin horario: " + cantsinhorario.ToString
 
