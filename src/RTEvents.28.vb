@@ -294,6 +294,10 @@ Partial Public Class RTEvents
             If DataGridView1.CurrentRow.Cells("Telefono").Value <> "" Then f.telefono = DataGridView1.CurrentRow.Cells("Telefono").Value
             If DataGridView1.CurrentRow.Cells("Fecha Nac.2").Value <> "" Then f.fnac = DataGridView1.CurrentRow.Cells("Fecha Nac.2").Value
             If DataGridView1.CurrentRow.Cells("Sueldo").Value <> "" Then f.sueldo = DataGridView1.CurrentRow.Cells("Sueldo").Value
+            If DataGridView1.CurrentRow.Cells("Correo").Value <> "" Then f.correo = DataGridView1.CurrentRow.Cells("Correo").Value
+            If DataGridView1.Columns.Contains("asigfam") Then f.asigfam = DataGridView1.CurrentRow.Cells("asigfam").Value.ToString
+            If DataGridView1.Columns.Contains("Activo2") Then f.chkact.Checked = (DataGridView1.CurrentRow.Cells("Activo2").Value.ToString = "1")
+
             ' The value must have at least three space-separated parts; only the third is passed
             ' to the editor.
             If DataGridView1.CurrentRow.Cells("Estado Civ.2").Value <> "" Then

@@ -17,8 +17,23 @@ Public Class editarusu
     Public ecivil As String
     Public contrato As String = ""
     Public asigfam As String = "0"
+    ''' <summary>
+    ''' Shows the values the caller set and fills the combos from the lists the worker tab uses;
+    ''' sex and civil status are picked by their description.
+    ''' </summary>
     Private Sub editarusu_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-
+        txtagnomb.Text = nombres
+        txtagdni.Text = dni
+        txtagcontr.Text = passlogueo
+        txtagcell.Text = telefono
+        txtagcorreo.Text = correo
+        chkasigfam.Checked = (asigfam = "1")
+        If fnac <> "" Then dtpagfnac.Value = Date.ParseExact(fnac, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
+        llenarcbo_id(cboagsexo, creardatatablews("sexo.listsexo"), "descripcion", "idsexo", True, "1", "Seleccione")
+        llenarcbo_id(cboestcivil, creardatatablews("estcivil.listestciv"), "descripcion", "idestcivil", True, "1", "Seleccione")
+        llenarcbo_id(cbocargo, creardatatablews("cargos.lstcargo1&nom=%%"), "Cargo", "ID_Cargo", True, "1", "Seleccione")
+        If sexo <> "" Then cboagsexo.SelectedIndex = cboagsexo.FindStringExact(sexo)
+        If ecivil <> "" Then cboestcivil.SelectedIndex = cboestcivil.FindStringExact(ecivil)
     End Sub
     Private Sub btnguardarus_Click(sender As System.Object, e As System.EventArgs) Handles btnguardarus.Click
 
@@ -60,7 +75,9 @@ Public Class editarusu
         Else
             act = "0"
         End If
-        ok = RTEvents.guardarusu(codusu, codusu, txtagnomb.Text, txtagdni.Text, txtagcontr.Text, txtagcell.Text, sexo, ecivil, txtagcorreo.Text, dtpagfnac.Value.ToString("yyyy-dd-MM"), cbocargo.Text, afam, act)
+        Dim cargo As String = IIf(cbocargo.SelectedIndex < 0 Or cbocargo.Text = "Seleccione", "", cbocargo.SelectedValue)
+        ok = RTEvents.guardarusu(codusu, enrollnumber, txtagnomb.Text, txtagdni.Text, txtagcontr.Text, txtagcell.Text, sexo, ecivil, txtagcorreo.Text, dtpagfnac.Value.ToString("dd/MM/yyyy"), cargo, afam, act)
+
 
         ' ok is a String, so VB converts it to Boolean here; guardarusu must return "True",
         ' "False" or numeric text, or this line throws.

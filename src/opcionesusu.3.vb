@@ -110,15 +110,15 @@ Partial Public Class opcionesusu
         End If
 
         If cbotipcompensacion.SelectedValue.ToString = "1" Then
-            hini = dtpiniciocomp.Value.Date - dtpiniciocomp.Value.Date
-            If hini.Minutes > minuthoraextra Then
+            hini = dtpfincomp.Value.TimeOfDay - dtpiniciocomp.Value.TimeOfDay
+            If hini.TotalMinutes > minuthoraextra Then
                 MsgBox("El tiempo a compensar es mayor a las horas extras", MsgBoxStyle.Exclamation, "Agregar Compensacion")
                 Exit Sub
             End If
         Else
             If cbotipcompensacion.SelectedValue.ToString = "2" Then
-                hini = dtpiniciocomp.Value.Date - dtpiniciocomp.Value.Date
-                If hini.Minutes > minutincumplimiento Then
+                hini = dtpfincomp.Value.TimeOfDay - dtpiniciocomp.Value.TimeOfDay
+                If hini.TotalMinutes > minutincumplimiento Then
                     MsgBox("El tiempo a compensar es mayor al tiempo de incumplimiento", MsgBoxStyle.Exclamation, "Agregar Compensacion")
                     Exit Sub
                 End If
@@ -250,10 +250,27 @@ Partial Public Class opcionesusu
         End If
     End Sub
 
+    ''' <summary>
+    ''' The worker's overtime (tiempoextra.lstte segundosextras) and schedule non-compliance
+    ''' (asist.incumpxfechaxusu incjoring, H:mm:ss) in the listed period, in minutes.
+    ''' </summary>
     Sub calcular_valores()
-
-
+        Dim f1 As String = dtpcomini.Value.ToString("dd/MM/yyyy")
+        Dim f2 As String = dtpcomfin.Value.ToString("dd/MM/yyyy")
+        minuthoraextra = 0
+        For Each fila As DataRow In creardatatablews("tiempoextra.lstte&val1=[codusuario." & codusuario & "&val2=[fecrsub1." & f1 & "&val3=[fecrsub2." & f2).Rows
+            minuthoraextra += Val(fila("segundosextras")) \ 60
+        Next
+        minutincumplimiento = 0
+        Dim dtinc As DataTable = creardatatablews("asist.incumpxfechaxusu&f1=" & f1 & "&f2=" & f2 & "&enrollnumber=" & enrollnumber)
+        If dtinc.Rows.Count > 0 Then
+            Dim partes As String() = dtinc.Rows(0)("incjoring").ToString.TrimStart("-"c).Split(":"c)
+            If partes.Length >= 2 Then minutincumplimiento = Val(partes(0)) * 60 + Val(partes(1))
+        End If
+        txthorasextra.Text = minuthoraextra.ToString
+        txtincumplimientohorario.Text = minutincumplimiento.ToString
     End Sub
+
 
 #End Region
 
