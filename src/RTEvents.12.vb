@@ -267,7 +267,7 @@ Partial Public Class RTEvents
 
                     End If
 
-                    If dr.Cells("Huella2").Value IsNot Nothing And inchuella Then
+                    If inchuella AndAlso dr.Cells("Huella2").Value IsNot Nothing Then
                         huella2 = dr.Cells("Huella2").Value.ToString
                     End If
 

@@ -52,7 +52,8 @@ Partial Public Class RTEvents
         If tipoproc = 1 Then
             If cbosincrotrab.Text = "Seleccione" Or cbosincrotrab.Text = "" Then MsgBox("Debe seleccionar un trabajador registrado en la plataforma") : Exit Sub
             If cbosincrotrabl.Text = "Seleccione" Or cbosincrotrabl.Text = "" Then MsgBox("Debe seleccionar un trabajador del lector asociado") : Exit Sub
-            idtrabws2 = Microsoft.VisualBasic.Left(cbosincrotrabl.Text, InStr(1, cbosincrotrabl.Text, "-") - 1)
+            ' The reader list holds bare ids.
+            idtrabws2 = cbosincrotrabl.Text
         End If
         If MsgBox("¿Confirma que desea sincronizar los registros con la base de datos?", MsgBoxStyle.YesNo, "Confirmacion") = MsgBoxResult.No Then Exit Sub
         Dim dttrabselect As New DataTable
@@ -71,7 +72,14 @@ Partial Public Class RTEvents
             Next
             dttrabselect.Rows.Add(row)
         Next
-        dttemp = LstRegMarcador(dtpinisincro.Value, dtpfinsincro.Value, dttrabselect, idtrabws, 0)
+        ' Mode 1 reads the reader worker's punches and stores them under the platform worker.
+        dttemp = LstRegMarcador(dtpinisincro.Value, dtpfinsincro.Value, dttrabselect, IIf(tipoproc = 1, idtrabws2, idtrabws), 0)
+        If tipoproc = 1 Then
+            For Each filatmp As DataRow In dttemp.Rows
+                filatmp("enrollnumber") = idtrabws.ToString
+            Next
+        End If
+
         ' With no worker filter the service gets the null marker instead of a worker number.
         If idtrabws = 0 Then param4 = "&val4=[nullarg.]" Else param4 = "&val4=[ermnum." & idtrabws.ToString
         ' The web service receives both dates as dd/MM/yyyy.
