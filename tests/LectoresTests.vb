@@ -58,7 +58,20 @@ Public Class LectoresTests
     End Sub
 
     <Fact>
+    Public Sub OrdenaLosIdsDeLosUsuariosDelLector()
+        Dim archivo = Terminal("USER|5|Ana|11|0|1|", "USER|9|Bea|22|0|1|")
+        Dim f = ConLector("chlstlector")
+        f.cbosincroaccion.SelectedIndex = 6
+        Clic(f, "Accion_Click")
+        Dim usuarios = File.ReadAllLines(archivo).Where(Function(l) l.StartsWith("USER|")).ToArray()
+        Assert.Equal({"USER|0|Ana|11|0|1|", "USER|1|Bea|22|0|1|"}, usuarios)
+
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub UnLectorSinTerminalNoConecta()
+
 
         Terminal()
         File.Delete(Path.Combine(Environment.GetEnvironmentVariable("ZKEM_STANDIN_DIR"), "127.0.0.1_4370.txt"))
