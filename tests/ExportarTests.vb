@@ -1,4 +1,4 @@
-''' <summary>A6: the grid and the import templates exported through the Excel stand-in.</summary>
+''' <summary>A6: the grid and the import templates exported through the Excel stand-in; A5's loaders.</summary>
 Public Class ExportarTests
     Inherits PruebaUi
 
@@ -32,7 +32,20 @@ Public Class ExportarTests
     End Sub
 
     <Fact>
+    Public Sub ElFormatoLyzAbreSuPropioCargador()
+        nivel = "1"
+        Dim f = Principal()
+        f.Show()
+        f.rdbformatoLyz.Checked = True
+        Clic(f, "rdbhextras_Click")
+        Assert.NotNull(Application.OpenForms("cargararchivoexcel"))
+        Application.OpenForms("cargararchivoexcel").Close()
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub ExportarFormatosDaLasCabecerasDeAsistenciaYHorasExtra()
+
         Dim carpeta = CarpetaNueva()
         Environment.SetEnvironmentVariable("EXCEL_STANDIN_DIR", carpeta)
         nivel = "1"
