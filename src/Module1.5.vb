@@ -299,6 +299,7 @@ Partial Module Module1
             Dim newStream As Stream = getResponse.GetResponseStream
             Dim sr As StreamReader = New StreamReader(newStream, System.Text.Encoding.GetEncoding("utf-8"))
             Dim Mensaje = sr.ReadToEnd()
+            getResponse.Close()
         Catch WebException As WebException
             escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message.ToString())
             Return False
@@ -318,6 +319,7 @@ Partial Module Module1
             Dim newStream As Stream = getResponse.GetResponseStream
             Dim sr As StreamReader = New StreamReader(newStream, System.Text.Encoding.GetEncoding("utf-8"))
             Dim Mensaje = sr.ReadToEnd()
+            getResponse.Close()
             ' On failure this stays "", so callers cannot tell a failed read from an empty file.
             resp = Mensaje
         Catch WebException As WebException
@@ -346,6 +348,7 @@ Partial Module Module1
             Dim newStream As Stream = getResponse.GetResponseStream
             Dim sr As StreamReader = New StreamReader(newStream, System.Text.Encoding.GetEncoding("utf-8"))
             Dim Mensaje = sr.ReadToEnd()
+            getResponse.Close()
         Catch WebException As WebException
             escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message.ToString())
         End Try
@@ -363,6 +366,7 @@ Partial Module Module1
             Dim newStream As Stream = getResponse.GetResponseStream
             Dim sr As StreamReader = New StreamReader(newStream, System.Text.Encoding.GetEncoding("utf-8"))
             Dim Mensaje = sr.ReadToEnd()
+            getResponse.Close()
             resp = Mensaje
         Catch WebException As WebException
             escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message.ToString())

@@ -249,7 +249,7 @@ Partial Public Class RTEvents
         Dim objimage As New DataGridViewImageColumn
         ' Image.FromFile throws if img\doc.png is missing next to the executable, and it keeps the
         ' file locked while the image lives.
-        Dim img As Image = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "img\doc.png")
+        Dim img As Image = Image.FromFile(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "img", "doc.png"))
         objimage.Image = img
         DataGridView1.Columns.Add(objimage)
         objimage.HeaderText = "Firma"

@@ -350,7 +350,7 @@ Partial Public Class RTEvents
         Dim imgColumn As New DataGridViewImageColumn
         ' The icon is loaded once and shared by every row. FromFile throws if img\doc.png is
         ' missing under the application folder.
-        img = Bitmap.FromFile(AppDomain.CurrentDomain.BaseDirectory & "img\doc.png")
+        img = Bitmap.FromFile(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "img", "doc.png"))
 
         Me.DataGridView1.Columns.Add(imgColumn)
         imgColumn.HeaderText = "Logo"

@@ -340,7 +340,7 @@ Partial Public Class RTEvents
         End If
         ' The name is wrapped in % like the "%%" used for the full list, so any returned row
         ' refuses the new name. Nothing can be added while the lookup returns rows.
-        If creardatatablews("cargos.lstcargo1&nom=%" + txtnomcargo.Text + "%").Rows.Count.ToString > 0 Then
+        If creardatatablews("cargos.lstcargo1&nom=%25" + txtnomcargo.Text + "%25").Rows.Count.ToString > 0 Then
             MsgBox("Nombre de Cargo repetido", vbExclamation, "Agregando Cargo")
             Exit Sub
         End If

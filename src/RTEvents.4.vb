@@ -77,8 +77,8 @@ Partial Public Class RTEvents
             Dim icono1 As Image
 
             ' If doc.png is missing, icono1 stays Nothing and rows with a document show no image.
-            If File.Exists(System.AppDomain.CurrentDomain.BaseDirectory & "img\doc.png") Then
-                icono1 = Image.FromFile(System.AppDomain.CurrentDomain.BaseDirectory & "img\doc.png")
+            If File.Exists(IO.Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "img", "doc.png")) Then
+                icono1 = Image.FromFile(IO.Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "img", "doc.png"))
             End If
 
             DataGridView1.Columns.Add(colboton)
@@ -250,14 +250,14 @@ Partial Public Class RTEvents
 
                 ' doc.png must exist in the base directory, because Image.FromFile throws if it is
                 ' missing.
-                icono1 = Image.FromFile(System.AppDomain.CurrentDomain.BaseDirectory & "img\doc.png")
+                icono1 = Image.FromFile(IO.Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "img", "doc.png"))
                 ' doc.png is the column default. Below, none.png replaces it only on rows whose
                 ' "archivo" is "0".
                 colboton.Image = icono1
                 DataGridView1.Columns.Add(colboton)
                 colboton.HeaderText = "Sustento"
                 colboton.Name = "img"
-                icono1 = Image.FromFile(System.AppDomain.CurrentDomain.BaseDirectory & "img\none.png")
+                icono1 = Image.FromFile(IO.Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "img", "none.png"))
                 Dim tablafer As DataTable
                 tablafer = creardatatablews("feriados.listfer")
                 If DataGridView1.Columns.Contains("archivo") Then

@@ -187,8 +187,8 @@ Partial Public Class RTEvents
             ' doc.png is missing, img stays Nothing and signed rows show no icon.
             Dim imagefirma As New DataGridViewImageColumn
             Dim img As Image
-            If File.Exists(AppDomain.CurrentDomain.BaseDirectory & "img\doc.png") = True Then
-                img = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "img\doc.png")
+            If File.Exists(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "img", "doc.png")) = True Then
+                img = Image.FromFile(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "img", "doc.png"))
             End If
             DataGridView1.Columns.Add(imagefirma)
             imagefirma.HeaderText = "Firma"

@@ -11,9 +11,9 @@ Public Class frmeditcontrato
         llenarcbo_id(cboregpens, creardatatablews("regimenpensionario.lstregpen"), "descripcion", "codregimenpensionario", False, "1", "Seleccione")
 
 
-        cbotipplanilla.SelectedValue = codtipplanilla
+        cbotipplanilla.SelectedValue = CStr(codtipplanilla)
 
-        cboregpens.SelectedValue = codregimenpensionario
+        cboregpens.SelectedValue = CStr(codregimenpensionario)
 
         If codregimenpensionario > 1 Then
 
@@ -29,12 +29,12 @@ Public Class frmeditcontrato
             txtaporteonp.Text = aporteregpensionario
         End If
 
-        cboregsalud.SelectedValue = codregimensegsalud
+        cboregsalud.SelectedValue = CStr(codregimensegsalud)
         If codregimensegsalud > 1 Then
 
             llenarcbo_id(cboeps, creardatatablews("eps.lsteps"), "nombre", "codeps", True, "1", "Seleccione")
 
-            cboeps.SelectedValue = codeps
+            cboeps.SelectedValue = CStr(codeps)
 
             txtaporteeps.Text = aporteeps
 

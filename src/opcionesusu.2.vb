@@ -94,7 +94,7 @@ Partial Public Class opcionesusu
             ' without the icon column.
             Try
                 Dim img As DataGridViewImageColumn = New DataGridViewImageColumn
-                Dim ic As Image = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "img\doc.png")
+                Dim ic As Image = Image.FromFile(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "img", "doc.png"))
                 img.Image = ic
                 DataGridView1.Columns.Add(img)
                 img.HeaderText = "Archivo"
@@ -106,7 +106,7 @@ Partial Public Class opcionesusu
                     ' The calendar column starts empty and is filled here from the hidden "fecha2"
                     ' value.
                     row.Cells("fecha").Value = row.Cells("fecha2").Value
-                    Dim ica As Image = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "img\unfile.png")
+                    Dim ica As Image = Image.FromFile(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "img", "unfile.png"))
                     ' Rows whose "archivo" is "0" get the no-file icon. Every other row keeps the
                     ' column's default document icon.
                     If row.Cells("archivo").Value = "0" Then
