@@ -140,8 +140,8 @@ Public Class formhoraextra
                     fechat = Convert.ToDateTime(fecha).AddDays(-sigdia5)
                     coltipjornada = "ingreso"
                     colrealmarc = "ingresoreal"
-                    fechaconc = Convert.ToDateTime("1900/01/01 " & dtphoraextra.Value.ToString("HH:mm:ss")).AddDays(sigdia1).ToString("dd/MM/yyyy HH:mm:ss")
-                    horaconv = Convert.ToDateTime("1900/01/01 " & hora).AddDays(sigdia1).ToString("dd/MM/yyyy HH:mm:ss")
+                    fechaconc = Convert.ToDateTime("1900/01/01 " & dtphoraextra.Value.ToString("HH:mm:ss")).AddDays(sigdia5).ToString("dd/MM/yyyy HH:mm:ss")
+                    horaconv = Convert.ToDateTime("1900/01/01 " & hora).AddDays(sigdia5).ToString("dd/MM/yyyy HH:mm:ss")
                     If dtphoraextra.Value > Convert.ToDateTime(lblingresov.Text) Then
                         lblsegundos.Text = (dtphoraextra.Value - Convert.ToDateTime(lblingresov.Text)).TotalSeconds.ToString()
                     End If
@@ -152,18 +152,18 @@ Public Class formhoraextra
                     fechat = Convert.ToDateTime(fecha).AddDays(-sigdia6)
                     coltipjornada = "salida"
                     colrealmarc = "salidareal"
-                    fechaconc = Convert.ToDateTime("1900/01/01 " & dtphoraextra.Value.ToString("HH:mm:ss")).AddDays(sigdia2).ToString("dd/MM/yyyy HH:mm:ss")
-                    horaconv = Convert.ToDateTime("1900/01/01 " & hora).AddDays(sigdia2).ToString("dd/MM/yyyy HH:mm:ss")
+                    fechaconc = Convert.ToDateTime("1900/01/01 " & dtphoraextra.Value.ToString("HH:mm:ss")).AddDays(sigdia6).ToString("dd/MM/yyyy HH:mm:ss")
+                    horaconv = Convert.ToDateTime("1900/01/01 " & hora).AddDays(sigdia6).ToString("dd/MM/yyyy HH:mm:ss")
                     indx = "2"
                 Case "Inicio_refrigerio2"
                     fechat = Convert.ToDateTime(fecha).AddDays(-sigdia7)
                     coltipjornada = "inirefrigerio"
-                    fechaconc = Convert.ToDateTime("1900/01/01 " & dtphoraextra.Value.ToString("HH:mm:ss")).AddDays(sigdia3).ToString("dd/MM/yyyy HH:mm:ss")
+                    fechaconc = Convert.ToDateTime("1900/01/01 " & dtphoraextra.Value.ToString("HH:mm:ss")).AddDays(sigdia7).ToString("dd/MM/yyyy HH:mm:ss")
                     indx = "2"
                 Case "Fin_refrigerio2"
                     fechat = Convert.ToDateTime(fecha).AddDays(-sigdia8)
                     coltipjornada = "finrefrigerio"
-                    fechaconc = Convert.ToDateTime("1900/01/01 " & dtphoraextra.Value.ToString("HH:mm:ss")).AddDays(sigdia4).ToString("dd/MM/yyyy HH:mm:ss")
+                    fechaconc = Convert.ToDateTime("1900/01/01 " & dtphoraextra.Value.ToString("HH:mm:ss")).AddDays(sigdia8).ToString("dd/MM/yyyy HH:mm:ss")
                     indx = "2"
                 Case Else
                     Exit Sub
