@@ -1144,16 +1144,5 @@ Public Module Methods3
         AddMethod("asistencia_h.historial1", Function(r) Sel(r, "SELECT strftime('%d/%m/%Y %H:%M:%S', fechamod) AS ""Fecha Modificacion"", COALESCE(usuario, '') AS Usuario, " &
             "COALESCE(ingreso, '') AS ""Ingreso Contabilizado"", COALESCE(salida, '') AS ""Salida Contabilizada"", COALESCE(inibreak, '') AS ""Inicio Break"", " &
             "COALESCE(finbreak, '') AS ""Fin Break"", COALESCE(autobreak, '') AS AutoBreak, COALESCE(obs, '') AS Observacion FROM asistencia_h WHERE codregistro = @val1 ORDER BY codasistencia_h"))
-
-        ' Compensation notes of the attendance detail and the day's schedule (preview); added only
-        ' when part 2 has not served them already.
-        Dim comp As String = "SELECT COALESCE(c.descripcion, '') AS descripcion FROM compensacion c JOIN usuario u ON u.codusuario = c.codusuario WHERE u.enrollnumber = @enrollnumber AND isodate(c.{0}) = isodate(@f1) ORDER BY c.codcompensacion"
-        If Not Methods.ContainsKey("compensacion.compxfincxusu") Then AddMethod("compensacion.compxfincxusu", Function(r) Sel(r, String.Format(comp, "fecha")))
-        If Not Methods.ContainsKey("compensacion.compxfcomxusu") Then AddMethod("compensacion.compxfcomxusu", Function(r) Sel(r, String.Format(comp, "fecharelacion")))
-        Dim jor As String = "SELECT j.nombre AS Jornada, t.nombre AS Registro, d.horario AS Horario, d.tolerancia AS Tolerancia, d.inicio AS ""Inicio deteccion"", d.fin AS ""Fin deteccion"", d.sigdia AS ""Sig. dia"" " &
-            "FROM jornadaxusuario x JOIN usuario u ON u.codusuario = x.codusuario JOIN jornada j ON j.codjornada = x.codjornada JOIN jornadadet d ON d.codjornada = x.codjornada " &
-            "LEFT JOIN tipjornada t ON t.codtipjornada = d.codtipjornada WHERE u.enrollnumber = @val1 AND isodate(x.fecha) = isodate(@val2) AND d.codtipjornada IN ({0}) ORDER BY d.codtipjornada"
-        If Not Methods.ContainsKey("jornada.jor1") Then AddMethod("jornada.jor1", Function(r) Sel(r, String.Format(jor, "1, 5")))
-        If Not Methods.ContainsKey("jornada.jor2") Then AddMethod("jornada.jor2", Function(r) Sel(r, String.Format(jor, "2, 6")))
     End Sub
 End Module
