@@ -69,8 +69,98 @@ Public Class LectoresTests
         f.Close()
     End Sub
 
+    ''' <summary>A worker entered in the database with a fingerprint, as the add-worker job leaves it.</summary>
+    Private Shared Function TrabajadorConHuella(ByVal huella As String) As String
+        Dim enroll = New Random().Next(50000, 90000).ToString
+        Assert.True(ejecutarcomandows("usuarios.addusu&val1=" & enroll & "&val2=4321&val3=2&val4=[nullarg.&val5=D" & enroll & "&val6=Lector " & enroll & "&val7=&val8=&val9=[nullarg.&val10=01/01/1990&val11=[nullarg.&val12=0"))
+        escribirhuellaws(enroll, huella)
+        Return enroll
+    End Function
+
+    <Fact>
+    Public Sub ListaLosTrabajadoresDeUnLector()
+        Terminal("USER|31|Carla|5|0|1|")
+        Dim f = ConLector("chelstmarcadores")
+        f.rdblector.Checked = True
+        Clic(f, "btnlistarusuarios_Click")
+        Dim fila = f.DataGridView1.Rows(0)
+        Assert.Equal(1, f.DataGridView1.Rows.Count)
+        Assert.Equal("31", fila.Cells("Id Trabajador").Value.ToString)
+        Assert.Equal("5", fila.Cells("Contraseña").Value.ToString)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EnviaTrabajadoresConHuellaYLosBorraDelLectorYLaBase()
+        Dim archivo = Terminal()
+        Dim enroll = TrabajadorConHuella("QUJDREVG")
+        Dim f = ConLector("chelstmarcadores")
+        f.rdbbd.Checked = True
+        Clic(f, "btnlistarusuarios_Click")
+        f.chkallgrid.Checked = True
+        Clic(f, "btntranfhuella2_Click")
+        Dim lineas = File.ReadAllLines(archivo)
+        Assert.Contains(lineas, Function(x) x.StartsWith("USER|" & enroll & "|"))
+        Assert.Contains(lineas, Function(x) x.StartsWith("TMP|" & enroll & "|") AndAlso x.EndsWith("|QUJDREVG"))
+
+        f.chkallgrid.Checked = False
+        Dim fila = f.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("Id Trabajador").Value.ToString = enroll)
+        f.DataGridView1.CurrentCell = fila.Cells("Id Trabajador")
+        fila.Selected = True
+        Dim l As CheckedListBox = f.chelstmarcadores
+        l.SetItemChecked(CType(l.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) r("ip").ToString = "127.0.0.1"), True)
+        Clic(f, "btnborrarusulector_Click")
+        Assert.DoesNotContain(File.ReadAllLines(archivo), Function(x) x.StartsWith("USER|" & enroll & "|"))
+        Assert.DoesNotContain(enroll, creardatatablews("usuarios.listusu").Rows.Cast(Of DataRow).Select(Function(r) r("enrollnumber").ToString))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CorregirIdGuardaLasMarcacionesDelLectorConElIdDeLaPlataforma()
+        Dim ayer = Date.Today.AddDays(-1)
+        Terminal("USER|77|Reloj|1|0|1|", "LOG|77|1|0|" & ayer.ToString("yyyy-MM-dd") & " 08:00:00|0")
+        Dim enroll = TrabajadorConHuella("")
+        Dim f = ConLector("chelstmarcadores")
+        f.cbosincroaccion.SelectedIndex = 2
+        Dim l As CheckedListBox = f.chlstlector
+        l.SelectedIndex = CType(l.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) r("ip").ToString = "127.0.0.1")
+        l.SetItemChecked(l.SelectedIndex, True)
+        f.chktrabsincro.Checked = True
+        f.cbosincrotrab.SelectedIndex = f.cbosincrotrab.FindString(enroll & "-")
+        Clic(f, "btnlistarusu_Click")
+        f.cbosincrotrabl.SelectedIndex = f.cbosincrotrabl.FindStringExact("77")
+        f.dtpinisincro.Value = ayer
+        f.dtpfinsincro.Value = Date.Today
+        Clic(f, "Accion_Click")
+        Dim guardadas = creardatatablews("asistencia.lstsincro2&val1=" & ayer.ToString("dd/MM/yyyy") & "&val2=" & Date.Today.ToString("dd/MM/yyyy") & "&val3=[nullarg.]&val4=[ermnum." & enroll)
+        Assert.Equal(1, guardadas.Rows.Count)
+        Assert.Contains("08:00:00", guardadas.Rows(0)("fecha").ToString)
+        Assert.Equal("Finalizo el proceso de sincronizacion con la base de datos", Mensajes.Last())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EnviaLasZonasHorariasDeLosTurnos()
+
+        Dim archivo = Terminal()
+        Dim nombre = "TZ" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        ejecutarcomandows("jornadas.addjor&val1=" & nombre & "&val2=1&val3=255|0|0|255&val4=0")
+        Dim cod = creardatatablews("jornadas.lstjor&val1=[nomjor." & nombre & "&val2=[codjor.]").Rows(0)("codjornada").ToString
+        ejecutarcomandows("jornadadet.addjordet&val1=" & cod & "&val2=1&val3=-60&val4=1900/01/01 06:10:00&val5=5&val6=60&val7=0")
+        ejecutarcomandows("jornadadet.addjordet&val1=" & cod & "&val2=2&val3=-60&val4=1900/01/01 14:20:00&val5=0&val6=60&val7=0")
+        Dim h = creardatatablews("jornadaxusuario.rangos")
+        Dim i = h.Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) r("h1").ToString.Contains("05:10") AndAlso r("h2").ToString.Contains("15:20"))
+        Dim f = ConLector("chelstmarcadores")
+        Clic(f, "Button1_Click")
+        Dim lineas = File.ReadAllLines(archivo)
+        Assert.Contains("TZ|" & (i + 1) & "|" & String.Concat(Enumerable.Repeat("05101520", 7)), lineas)
+        Assert.Contains("TZ|50|" & String.Concat(Enumerable.Repeat("00002359", 7)), lineas)
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub UnLectorSinTerminalNoConecta()
+
 
 
         Terminal()

@@ -84,7 +84,7 @@ CREATE TABLE IF NOT EXISTS huella (idusu TEXT PRIMARY KEY, plantilla TEXT);
     Const Seed As String = "
 INSERT INTO login (idlogueo, usuario, password, nivel) VALUES (1, 'admin', 'admin', 1);
 INSERT INTO jerarquia VALUES (1, 'Superadministrador'), (2, 'Administrador'), (3, 'Supervisor'), (4, 'Consulta');
-INSERT INTO marcador VALUES (0, 'Lector USB', '', '', ''), (1, 'Terminal 1', '127.0.0.1', '4370', '1');
+INSERT INTO marcador VALUES (0, 'Lector USB', '', '0', '1'), (1, 'Terminal 1', '127.0.0.1', '4370', '1');
 INSERT INTO sexo VALUES (1, 'Masculino'), (2, 'Femenino');
 INSERT INTO estcivil VALUES (1, 'Soltero'), (2, 'Casado'), (3, 'Viudo'), (4, 'Divorciado'), (5, 'Conviviente');
 INSERT INTO estadousuario VALUES (1, 'Activo'), (2, 'Cesado');
