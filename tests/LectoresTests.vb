@@ -104,6 +104,8 @@ Public Class LectoresTests
         Assert.Contains(lineas, Function(x) x.StartsWith("TMP|" & enroll & "|") AndAlso x.EndsWith("|QUJDREVG"))
 
         f.chkallgrid.Checked = False
+        Clic(f, "btnlistarusuarios_Click")
+        Assert.False(f.DataGridView1.Columns.Contains("Huella2"))
         Dim fila = f.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("Id Trabajador").Value.ToString = enroll)
         f.DataGridView1.CurrentCell = fila.Cells("Id Trabajador")
         fila.Selected = True
