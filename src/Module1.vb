@@ -224,6 +224,9 @@ Partial Module Module1
         End If
 
         dgView.DataSource = Nothing
+        ' Under Mono the current cell outlives the rows Columns.Clear removes, and leaving it then
+        ' throws; it is let go first (also in llenardatagrid2).
+        dgView.CurrentCell = Nothing
         dgView.Columns.Clear()
         dgView.DataSource = dt2
 
@@ -280,6 +283,7 @@ Partial Module Module1
 
             'Eliminamos todas las filas y columnas
             dgView.DataSource = Nothing
+            dgView.CurrentCell = Nothing
             dgView.Columns.Clear()
             dgView.Rows.Clear()
             Dim total As Integer = 0
@@ -384,8 +388,8 @@ Partial Module Module1
 
 
     Public Function ObtenerMaximo(dt As DataTable, nombreColumna As String) As Integer
-        ' Inicializar el valor máximo con el valor más bajo posible
-        Dim maximo As Integer = Integer.MinValue
+        ' Starts at 0, so an empty table gives 0 (the first new code is then 1).
+        Dim maximo As Integer = 0
 
         ' Iterar a través de las filas en el DataTable
         For Each fila As DataRow In dt.Rows

@@ -25,13 +25,13 @@ Partial Public Class RTEvents
 inicio:
         If txtagnomb.Text = "" Then MsgBox("Ingrese nombre de usuario", MsgBoxStyle.Exclamation, "Nombre de Trabajador") : txtagnomb.Focus() : Exit Sub
         If txtagnomb.Text.Length < 2 Then MsgBox("la longitud minima es de 2 carateres", MsgBoxStyle.Exclamation, "Nombre de trabajador") : txtagnomb.Focus() : Exit Sub
-        If dtusugral.Select("nombres='" & txtagnomb.Text.Replace("'", "''") & "'").Length > 0 Then
+        If dtusugral.Columns.Contains("nombres") AndAlso dtusugral.Select("nombres='" & txtagnomb.Text.Replace("'", "''") & "'").Length > 0 Then
             MsgBox("Nombre de usuario repetido", MsgBoxStyle.Exclamation, Title)
             Exit Sub
         End If
         If txtagdni.Text = "" Then MsgBox("Ingrese DNI de usuario", MsgBoxStyle.Exclamation, "DNI Trabajador") : txtagdni.Focus() : Exit Sub
         If txtagdni.Text.Length < 5 Then MsgBox("La longitud minima es de 5 carateres", MsgBoxStyle.Exclamation, "DNI Trabajador") : txtagdni.Focus() : Exit Sub
-        If dtusugral.Select("dni='" & txtagdni.Text.Replace("'", "''") & "'").Length > 0 Then
+        If dtusugral.Columns.Contains("dni") AndAlso dtusugral.Select("dni='" & txtagdni.Text.Replace("'", "''") & "'").Length > 0 Then
             MsgBox("N. Documento repetido", MsgBoxStyle.Exclamation, Title)
             txtagdni.Focus()
             Exit Sub

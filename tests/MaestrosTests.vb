@@ -45,29 +45,6 @@ Public Class MaestrosTests
         Return g.Rows.Cast(Of DataGridViewRow).Count(Function(x) Convert.ToString(x.Cells(columna).Value) = valor)
     End Function
 
-    ''' <summary>Runs abrir, which shows a T modally, and runs accion on that dialog once it shows (then closes it if still open).</summary>
-    Private Shared Sub EnDialogo(Of T As Form)(ByVal abrir As Action, ByVal accion As Action(Of T))
-        Dim visto As Boolean = False
-        Dim err As Exception = Nothing
-        Using reloj As New Timer With {.Interval = 50}
-            AddHandler reloj.Tick, Sub()
-                                       Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
-                                       If d Is Nothing OrElse visto Then Return
-                                       visto = True
-                                       Try
-                                           accion(d)
-                                       Catch ex As Exception
-                                           err = ex
-                                       End Try
-                                       If Not d.IsDisposed AndAlso d.Visible Then d.Close()
-                                   End Sub
-            reloj.Start()
-            abrir()
-        End Using
-        If err IsNot Nothing Then Throw New Exception(err.Message, err)
-        Assert.True(visto, GetType(T).Name & " no se mostró")
-    End Sub
-
     <Fact>
     Public Sub ElLectorPorJornadaSeListaYSeGuarda()
         Dim f = Abrir(4)

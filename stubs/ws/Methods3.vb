@@ -946,7 +946,7 @@ Public Module Methods3
             "CASE WHEN EXISTS (SELECT 1 FROM archivo a WHERE a.nombre = 'Firma_' || m.enrollnumber || '.jpg') THEN 'Firma_' || m.enrollnumber || '.jpg' ELSE '' END AS file " &
             "FROM marcacion m LEFT JOIN usuario u ON u.enrollnumber = m.enrollnumber LEFT JOIN marcador k ON CAST(k.idmarcador AS TEXT) = CAST(m.codmachine AS TEXT) " &
             "WHERE (@p0 IS NULL OR m.enrollnumber = @p0) AND (@p1 IS NULL OR date(m.fechahora) >= @p1) AND (@p2 IS NULL OR date(m.fechahora) <= @p2) " &
-            "AND (@p3 IS NULL OR COALESCE(m.procesado, 0) = @p3) AND (@p4 IS NULL OR k.nombre = @p4) " &
+            "AND (@p3 IS NULL OR COALESCE(m.procesado, 0) = CAST(@p3 AS INTEGER)) AND (@p4 IS NULL OR k.nombre = @p4) " &
             "AND (@p5 IS NULL OR u.codusuario IN (SELECT codusuario FROM trabajadorxempresa WHERE codempresa = @p5)) " &
             "AND (@p6 IS NULL OR u.codusuario IN (SELECT codusuario FROM trabajadorxsede WHERE codsede = @p6)) " &
             "AND (@p7 IS NULL OR u.codusuario IN (SELECT codusuario FROM trabajadorxarea WHERE codarea = @p7)) " &
