@@ -55,6 +55,8 @@ Partial Module Module1
     ''' </summary>
     Public Sub ConvertirCeldaAComboBox(ByVal dgv As DataGridView, ByVal r As Integer, ByVal c As Integer, ByVal combo As DataGridViewComboBoxCell)
         dgv.Rows(r).Cells(c) = combo
+        ' Mono's Cells(c) setter inserts instead of replacing: drop the old cell pushed to c + 1.
+        If dgv.Rows(r).Cells.Count > dgv.ColumnCount Then dgv.Rows(r).Cells.RemoveAt(c + 1)
     End Sub
 
     ''' <summary>
@@ -62,6 +64,7 @@ Partial Module Module1
     ''' </summary>
     Public Sub ConvertirCeldaATextbox(ByVal dgv As DataGridView, ByVal r As Integer, ByVal c As Integer, ByVal texto As DataGridViewTextBoxCell)
         dgv.Rows(r).Cells(c) = texto
+        If dgv.Rows(r).Cells.Count > dgv.ColumnCount Then dgv.Rows(r).Cells.RemoveAt(c + 1)
     End Sub
 
     ''' <summary>

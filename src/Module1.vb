@@ -143,7 +143,8 @@ Partial Module Module1
         End If
 
         Dim fila = dt2.NewRow()
-        If dt2.Columns.Count > 1 Then
+        ' A one-column list (display = value, e.g. jornadaxusuario.lstjxugr) is bound as it is too.
+        If dt2.Columns.Count > 1 OrElse dt2.Columns.Contains(display) AndAlso display = value Then
             fila(display) = blankdisplay
             fila(value) = blankval
             If blank = True Then

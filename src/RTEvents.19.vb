@@ -194,14 +194,11 @@ Partial Public Class RTEvents
                                 Catch ex As Exception
                                 End Try
                             Next
-                            ' Stops at RowCount - 2, one row short of the delete loop above, so
-                            ' the last grid row gets no yearly writes.
-                            For u = 0 To DataGridView1.RowCount - 2
+                            For u = 0 To DataGridView1.RowCount - 1
                                 Try
                                     ' The row is written when cell 2 has a value. The shift code
-                                    ' is the part of cell 3 before its first hyphen. If cell 3 has
-                                    ' no hyphen, InStr gives 0, Left receives -1 and throws, and
-                                    ' the catch skips the row.
+                                    ' is the part of cell 3 before its first hyphen, or the whole
+                                    ' cell (the picker's codjornada) when it has none.
                                     If Not DataGridView1.Rows(u).Cells(2).Value Is Nothing Then
                                         ' The year is walked as OLE Automation day numbers from
                                         ' January 1 to December 31 inclusive, one call per day.
@@ -213,7 +210,7 @@ Partial Public Class RTEvents
                                             ' current culture's date separator. The year-mode val3
                                             ' therefore follows the machine's culture, while month
                                             ' mode always sends a literal slash.
-                                            ejecutarcomandows("jornadaxusuario.addjorxus&val1=" & Microsoft.VisualBasic.Strings.Left(DataGridView1.Rows(u).Cells(3).Value, (InStr(1, DataGridView1.Rows(u).Cells(3).Value, "-") - 1)) & "&val2=" & DataGridView1.Rows(u).Cells(0).Value & "&val3=" & Date.FromOADate(fech).ToString("yyyy/MM/dd"), "view")
+                                            ejecutarcomandows("jornadaxusuario.addjorxus&val1=" & Split(DataGridView1.Rows(u).Cells(3).Value, "-")(0).Trim & "&val2=" & DataGridView1.Rows(u).Cells(0).Value & "&val3=" & Date.FromOADate(fech).ToString("yyyy/MM/dd"), "view")
                                         Next
                                     End If
                                 Catch ex As Exception
