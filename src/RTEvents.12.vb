@@ -83,15 +83,15 @@ Partial Public Class RTEvents
                         ' same ID, DNI or name are both checked against the old list and not
                         ' against each other. Quotes are doubled so a name like O'Neil stays a
                         ' valid Select filter.
-                        If dtusugral.Select("enrollnumber='" & idtrabajadorrtf.Replace("'", "''") & "'").Length > 0 Then
+                        If dtusugral.Columns.Contains("enrollnumber") AndAlso dtusugral.Select("enrollnumber='" & idtrabajadorrtf.Replace("'", "''") & "'").Length > 0 Then
                             DataGridView1.Rows(i).Cells("Observaciones").Value &= "| El ID de usuario ya existe, "
                             puedeimportar = False
                         End If
-                        If dtusugral.Select("dni='" & doitrabajador.Replace("'", "''") & "'").Length > 0 Then
+                        If dtusugral.Columns.Contains("dni") AndAlso dtusugral.Select("dni='" & doitrabajador.Replace("'", "''") & "'").Length > 0 Then
                             DataGridView1.Rows(i).Cells("Observaciones").Value &= "| El DNI de usuario ya existe, "
                             puedeimportar = False
                         End If
-                        If dtusugral.Select("nombres='" & nombtrabajador.Replace("'", "''") & "'").Length > 0 Then
+                        If dtusugral.Columns.Contains("nombres") AndAlso dtusugral.Select("nombres='" & nombtrabajador.Replace("'", "''") & "'").Length > 0 Then
                             DataGridView1.Rows(i).Cells("Observaciones").Value &= "| El nombres de usuario ya existe, "
                             puedeimportar = False
                         End If
