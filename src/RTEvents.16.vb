@@ -262,7 +262,7 @@ Partial Public Class RTEvents
             End If
         End If
 
-        If (cbonomjornadadet.SelectedIndex = 3 Or cbonomjornadadet.SelectedIndex = 1) And Numtolerancia.Value > 0 Then
+        If (cbonomjornadadet.SelectedIndex = 1 Or cbonomjornadadet.SelectedIndex = 5) And Numtolerancia.Value > 0 Then
             MsgBox("No se puede agregar una tolerancia mayor a Cero en el Horario de salida ", MsgBoxStyle.Exclamation, Title)
             Exit Sub
         End If

@@ -217,11 +217,18 @@ Public Class MaestrosTests
         Assert.Contains("Contrato modificado exitosamente", Mensajes)
         Clic(f, "btnlstcontrato_Click")
         Assert.Equal("AFP Integra", Fila(g, "descripcion", otro).Cells("Regn.Pensionario").Value)
+        Dim guardado = Nuevo("Contrato")
+        Fila(g, "descripcion", otro).Cells("descripcion").Value = guardado
+        Clic(f, "btnguardarcontrato_Click")
+        Clic(f, "btnlstcontrato_Click")
+        Assert.Equal("AFP Integra", Fila(g, "descripcion", guardado).Cells("Regn.Pensionario").Value)
+        otro = guardado
         Clic(f, "btnborrarcontrato_Click")
         Clic(f, "btnlstcontrato_Click")
         Assert.Null(Fila(g, "descripcion", otro))
         Assert.Equal({"Contrato agregado exitosamente", "Descripcion de contrato repetida", "Contrato modificado exitosamente",
-                      "Datos eliminados"}, Mensajes.ToArray())
+                      "Datos guardados", "Datos eliminados"}, Mensajes.ToArray())
+
     End Sub
 
     <Fact>
@@ -315,6 +322,24 @@ Public Class MaestrosTests
         Assert.Equal({"Jornada agregada exitosamente", "Nombre de jornada repetido", "Horario agregado exitosamente", "Horario agregado exitosamente",
                       "El tipo de jonada que ha seleccionado ya esta en lista", "¿Confirma que desea borrar el tiempo de jornada en seleccion?",
                       "Jornada eliminada exitosamente", "¿Confirma que desea borrar la jornada en seleccion?", "Jornada eliminada exitosamente"}, Mensajes.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub LasEntradasYElFinDeRefrigerioAdmitenTolerancia()
+        Dim f = Abrir(4)
+        f.cbonomjornada.Text = Nuevo("Turno")
+        f.cbointervalo.Text = "Diaria"
+        Clic(f, "btnagjornada_Click")
+        Invocar(f, "cbonomjornadadet_Click", f.cbonomjornadadet, EventArgs.Empty)
+        For Each slot In {0, 3}
+            f.cbonomjornadadet.SelectedIndex = slot
+            f.dtphorario.Value = Today.AddHours(8 + slot)
+            f.NumAntes.Value = -30
+            f.NumDespues.Value = 30
+            f.Numtolerancia.Value = 5
+            Clic(f, "btnagrjordet_Click")
+        Next
+        Assert.Equal({"Jornada agregada exitosamente", "Horario agregado exitosamente", "Horario agregado exitosamente"}, Mensajes.ToArray())
     End Sub
 
     <Fact>
