@@ -301,6 +301,8 @@ Public Class AsistenciaTests
         ruta = CarpetaNueva()
         Detalle(r, 19, Sub(p)
                            Assert.Equal("08:20:00", Columna(p, "06/05/2024", "Ingreso Real"))
+                           Assert.Equal("Excepcion feriado", Columna(p, "09/05/2024", "Ingreso Real"))
+                           Assert.Equal("45:00:00", Columna(p, "TOTAL:", "Jornada Laboral Horario"))
                            p.chk2.Checked = True
                            p.NumericUpDown2.Value = 7
                            Clic(p, "btnexport_Click")
@@ -315,7 +317,10 @@ Public Class AsistenciaTests
     <Fact>
     Public Sub IncumplimientoYTardanzasDelResumenDanElDiaTarde()
         Dim r = Fila(Reporte(1), "Id Trabajador", enroll)
-        Detalle(r, 22, Sub(p) Assert.Equal("08:20:00", Columna(p, "06/05/2024", "Ingreso Real")))
+        Detalle(r, 22, Sub(p)
+                           Assert.Equal("08:20:00", Columna(p, "06/05/2024", "Ingreso Real"))
+                           Assert.Equal("09:00", Columna(p, "TOTAL:", "Incumplimiento por Falta"))
+                       End Sub)
         Detalle(r, 23, Sub(p) Assert.Equal("08:20:00", Columna(p, "06/05/2024", "Ingreso Real")))
     End Sub
 
