@@ -7,7 +7,6 @@
 ''' </summary>
 Public Class AsistenciaTests
     Inherits PruebaUi
-    Implements IDisposable
 
     ' Punches of May 2024 (schedule on days 6 to 10, holiday on the 9th): the 6th 20 minutes late,
     ' the 7th one hour of overtime (and a stray punch at 12:30), the 8th absent, the 10th leaves 30 minutes early.
@@ -21,23 +20,6 @@ Public Class AsistenciaTests
         Preparar()
         Mensajes.Clear()
     End Sub
-
-    ''' <summary>Closes the windows the test opened, also when it failed halfway.</summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is RTEvents OrElse TypeOf x Is preview OrElse TypeOf x Is formhoraextra).ToList()
-            f.Close()
-        Next
-        nivel = "1"
-    End Sub
-
-    Private Shared Function Abrir(ByVal pestana As Integer) As RTEvents
-        nivel = "1" : idlogin = "1" : cusu = "1"
-        Dim f = Principal()
-        f.Show()
-        f.TabControl2.SelectedIndex = pestana
-        Application.DoEvents()
-        Return f
-    End Function
 
     ''' <summary>Picks in a combo, after its own list is loaded by handler, the item whose column holds texto; gives its value.</summary>
     Private Shared Function Elegir(ByVal f As RTEvents, ByVal combo As ComboBox, ByVal handler As String, ByVal columna As String, ByVal texto As String) As String
@@ -176,12 +158,6 @@ Public Class AsistenciaTests
         Dim g = p.dgvpreview
         Dim c = g.Columns.Cast(Of DataGridViewColumn).First(Function(x) x.HeaderText.Equals(titulo, StringComparison.OrdinalIgnoreCase)).Index
         Return Convert.ToString(g.Rows.Cast(Of DataGridViewRow).First(Function(x) Convert.ToString(x.Cells(0).Value).StartsWith(fecha)).Cells(c).Value)
-    End Function
-
-    Private Shared Function CarpetaNueva() As String
-        Dim d = Path.Combine(Path.GetTempPath(), "veltavia-asis-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(d)
-        Return d
     End Function
 
     ' ---------------------------------------------------------------- A1 reports

@@ -128,6 +128,7 @@ End Class
 ''' </summary>
 <Collection("ui")>
 Public MustInherit Class PruebaUi
+    Implements IDisposable
     Protected ReadOnly ws As ServidorWs
 
     Public Sub New(ByVal servidor As ServidorWs)
@@ -136,7 +137,38 @@ Public MustInherit Class PruebaUi
         ResponderDialogos()
     End Sub
 
+    ''' <summary>Closes the windows the test opened, also when it failed halfway.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            f.Close()
+        Next
+        nivel = "1"
+    End Sub
+
+    ''' <summary>The main window as after the admin's login, on tab <paramref name="pestana"/> of TabControl2.</summary>
+    Protected Shared Function Abrir(ByVal pestana As Integer) As RTEvents
+        nivel = "1" : idlogin = "1" : cusu = "1"
+        Dim f = Principal()
+        f.Show()
+        f.TabControl2.SelectedIndex = pestana
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>A name the shared database has not seen (letters, digits and a space, as the forms allow).</summary>
+    Protected Shared Function Nuevo(ByVal prefijo As String) As String
+        Return prefijo & " " & Guid.NewGuid().ToString("N").Substring(0, 8)
+    End Function
+
+    ''' <summary>A new empty folder for what a test writes.</summary>
+    Protected Shared Function CarpetaNueva() As String
+        Dim d = Path.Combine(Path.GetTempPath(), "veltavia-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+
     ''' <summary>Runs the action inside a message loop started by the first tick of a timer.</summary>
+
     Protected Shared Sub EnBucle(ByVal accion As Action)
         Dim t As New Timer With {.Interval = 10}
         Dim err As Exception = Nothing

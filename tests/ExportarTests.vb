@@ -6,12 +6,6 @@ Public Class ExportarTests
         MyBase.New(servidor)
     End Sub
 
-    Private Shared Function CarpetaNueva() As String
-        Dim d = Path.Combine(Path.GetTempPath(), "veltavia-exp-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(d)
-        Return d
-    End Function
-
     <Fact>
     Public Sub GuardarEscribeLaGrillaEnLaCarpetaDeBoletas()
         nivel = "1"

@@ -6,33 +6,10 @@
 ''' </summary>
 Public Class MaestrosTests
     Inherits PruebaUi
-    Implements IDisposable
 
     Public Sub New(ByVal servidor As ServidorWs)
         MyBase.New(servidor)
     End Sub
-
-    ''' <summary>Closes the windows the test opened, also when it failed halfway.</summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is RTEvents OrElse TypeOf x Is configuracion_usu).ToList()
-            f.Close()
-        Next
-    End Sub
-
-    ''' <summary>The main window as after the admin's login, on tab <paramref name="pestana"/> of TabControl2.</summary>
-    Private Shared Function Abrir(ByVal pestana As Integer) As RTEvents
-        nivel = "1" : idlogin = "1" : cusu = "1"
-        Dim f = Principal()
-        f.Show()
-        f.TabControl2.SelectedIndex = pestana
-        Application.DoEvents()
-        Return f
-    End Function
-
-    ''' <summary>A name the shared database has not seen (letters, digits and a space, as the forms allow).</summary>
-    Private Shared Function Nuevo(ByVal prefijo As String) As String
-        Return prefijo & " " & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
 
     ''' <summary>The first row whose cell in columna holds valor, made the current row; Nothing if none.</summary>
     Private Shared Function Fila(ByVal g As DataGridView, ByVal columna As String, ByVal valor As String) As DataGridViewRow

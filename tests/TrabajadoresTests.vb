@@ -5,30 +5,10 @@
 ''' </summary>
 Public Class TrabajadoresTests
     Inherits PruebaUi
-    Implements IDisposable
 
     Public Sub New(ByVal servidor As ServidorWs)
         MyBase.New(servidor)
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is RTEvents OrElse TypeOf x Is opcionesusu OrElse TypeOf x Is asignarcontrato).ToList()
-            f.Close()
-        Next
-    End Sub
-
-    Private Shared Function Abrir(ByVal pestana As Integer) As RTEvents
-        nivel = "1" : idlogin = "1" : cusu = "1"
-        Dim f = Principal()
-        f.Show()
-        f.TabControl2.SelectedIndex = pestana
-        Application.DoEvents()
-        Return f
-    End Function
-
-    Private Shared Function Nuevo(ByVal prefijo As String) As String
-        Return prefijo & " " & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
 
     ''' <summary>A worker stored through the stand-in: {enroll, codusuario, nombre, dni}.</summary>
     Private Shared Function Alta() As String()
