@@ -262,6 +262,18 @@ Public Class AsistenciaTests
                           Assert.Equal("Falta", Columna(p, "08/05/2024", "Estado"))
                           Assert.Contains("Asistencia: 4, Falta: 1, Descanso: 0, No contabilizado: 0, Feriado: 0, Sin horario: 0", p.lblstdsfaltas.Text)
                       End Sub)
+        ' A vacation on the absent day makes it "No contabilizado".
+        Dim codusu = creardatatablews("usuarios.codusuxerrnm&errnm=" & enroll).Rows(0)("codusuario").ToString
+        ejecutarcomandows("vacaciones.addvacac&val1=" & codusu & "&val2=08/05/2024&val3=08/05/2024")
+        Try
+            r = Fila(Reporte(1), "Id Trabajador", enroll)
+            Detalle(r, 3, Sub(p) Assert.Contains("Falta: 0, Descanso: 0, No contabilizado: 1,", p.lblstdsfaltas.Text))
+        Finally
+            For Each v As DataRow In creardatatablews("vacaciones.lstvacac&val1=" & codusu & "&val2=01/05/2024&val3=31/05/2024").Rows
+                ejecutarcomandows("vacaciones.delvacac&val1=" & v("idvacaciones").ToString)
+            Next
+        End Try
+
     End Sub
 
     <Fact>
