@@ -25,8 +25,41 @@ Public Class ExportarTests
         f.Close()
     End Sub
 
+    ''' <summary>A private field declared in the type of obj or in one of its base types.</summary>
+    Private Shared Function CampoBase(ByVal obj As Object, ByVal nombre As String) As Object
+        Dim t = obj.GetType()
+        While t.GetField(nombre, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) Is Nothing
+            t = t.BaseType
+        End While
+        Return t.GetField(nombre, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(obj)
+    End Function
+
+    <Fact>
+    Public Sub GuardarComoEscribeLaGrillaDondeSeElige()
+        Dim f = Abrir(2)
+        Dim nombre = Nuevo("Exportada")
+        f.txtnomarea.Text = nombre
+        Clic(f, "btnagrarea_Click")
+        Dim destino = Path.Combine(CarpetaNueva(), "areas.xls")
+        Dim d As SaveFileDialog = f.SaveFileDialog1
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim forma As Form = CampoBase(d, "form")
+                               If forma Is Nothing OrElse Not forma.Visible Then Return
+                               t.Stop()
+                               CType(CampoBase(d, "fileNameComboBox"), ComboBox).Text = destino
+                               CType(CampoBase(d, "openSaveButton"), Button).PerformClick()
+                           End Sub
+        t.Start()
+        Clic(f, "GuardarComoToolStripMenuItem_Click")
+        t.Dispose()
+        Assert.Contains(nombre, File.ReadAllLines(destino).Select(Function(l) l.Split(vbTab)(0)))
+        Directory.Delete(Path.GetDirectoryName(destino), True)
+    End Sub
+
     <Fact>
     Public Sub ElFormatoLyzAbreSuPropioCargador()
+
         nivel = "1"
         Dim f = Principal()
         f.Show()
