@@ -34,27 +34,6 @@ Public Module Methods2
         Return ""
     End Function
 
-    ' Rows of a parameterised SELECT (@p0, @p1... = values) as text, "" for null.
-    Private Function M2Rows(sql As String, ParamArray values() As Object) As List(Of Dictionary(Of String, String))
-        Dim q As New Req()
-        For i As Integer = 0 To values.Length - 1
-            q.Params("p" & i) = If(values(i) Is Nothing, DBNull.Value, values(i))
-        Next
-        Dim list As New List(Of Dictionary(Of String, String))
-        Using cmd As SqliteCommand = MakeCommand(q, sql)
-            Using rd As SqliteDataReader = cmd.ExecuteReader()
-                While rd.Read()
-                    Dim row As New Dictionary(Of String, String)
-                    For i As Integer = 0 To rd.FieldCount - 1
-                        row(rd.GetName(i)) = If(rd.IsDBNull(i), "", Convert.ToString(rd.GetValue(i), CultureInfo.InvariantCulture))
-                    Next
-                    list.Add(row)
-                End While
-            End Using
-        End Using
-        Return list
-    End Function
-
     ' A stored time of the record of fecha as a date-time: real dates are kept, 1900 dates count
     ' days from 1900-01-01, bare times fall on fecha (+ extraDays).
     Private Function M2Place(fecha As Date, text As String, extraDays As Integer) As Date?
@@ -79,16 +58,16 @@ Public Module Methods2
         Dim sql As New StringBuilder()
         Dim w As New Req()
         Dim n As Integer = 0
-        For Each u In M2Rows("SELECT codusuario, enrollnumber FROM usuario WHERE @p0 IS NULL OR enrollnumber = @p0", r.Value("val3"))
+        For Each u In Query("SELECT codusuario, enrollnumber FROM usuario WHERE @p0 IS NULL OR enrollnumber = @p0", r.Value("val3"))
             Dim perDay As New Dictionary(Of String, Long)
-            For Each a In M2Rows("SELECT fecha, COALESCE(indxhorario, 1) AS indx, COALESCE(NULLIF(salidareal, ''), salida) AS sal, finjor, COALESCE(sigdia2, 0) AS sd2 " &
+            For Each a In Query("SELECT fecha, COALESCE(indxhorario, 1) AS indx, COALESCE(NULLIF(salidareal, ''), salida) AS sal, finjor, COALESCE(sigdia2, 0) AS sd2 " &
                                  "FROM asistencia WHERE codusuario = @p0 AND fecha BETWEEN @p1 AND @p2", u("codusuario"), f1, f2)
                 Dim fecha As Date = Date.ParseExact(a("fecha"), "yyyy-MM-dd", CultureInfo.InvariantCulture)
                 Dim salida As Date? = M2Place(fecha, a("sal"), CInt(Val(a("sd2"))))
                 If salida Is Nothing Then Continue For
                 Dim fin As Date? = M2Place(fecha, a("finjor"), 0)
                 If fin Is Nothing Then
-                    Dim slot = M2Rows("SELECT d.horario, COALESCE(d.sigdia, 0) AS sigdia FROM jornadaxusuario x JOIN jornadadet d ON d.codjornada = x.codjornada " &
+                    Dim slot = Query("SELECT d.horario, COALESCE(d.sigdia, 0) AS sigdia FROM jornadaxusuario x JOIN jornadadet d ON d.codjornada = x.codjornada " &
                                       "WHERE x.codusuario = @p0 AND x.fecha = @p1 AND d.codtipjornada = @p2", u("codusuario"), a("fecha"), If(a("indx") = "2", 6, 2))
                     If slot.Count = 0 Then Continue For
                     fin = M2Place(fecha, slot(0)("horario"), CInt(Val(slot(0)("sigdia"))))

@@ -21,36 +21,6 @@ Public Module Methods3
 
     ' ---------------------------------------------------------------- data helpers
 
-    ' Runs a parameterised SELECT (@p0, @p1... = values) and gives its rows as text ("" for null).
-    Function Query(sql As String, ParamArray values() As Object) As List(Of Dictionary(Of String, String))
-        Dim q As New Req()
-        For i As Integer = 0 To values.Length - 1
-            q.Params("p" & i) = If(values(i) Is Nothing, DBNull.Value, values(i))
-        Next
-        Dim list As New List(Of Dictionary(Of String, String))
-        Using cmd As SqliteCommand = MakeCommand(q, sql)
-            Using rd As SqliteDataReader = cmd.ExecuteReader()
-                While rd.Read()
-                    Dim row As New Dictionary(Of String, String)
-                    For i As Integer = 0 To rd.FieldCount - 1
-                        row(rd.GetName(i)) = If(rd.IsDBNull(i), "", Convert.ToString(rd.GetValue(i), CultureInfo.InvariantCulture))
-                    Next
-                    list.Add(row)
-                End While
-            End Using
-        End Using
-        Return list
-    End Function
-
-    ' Runs a parameterised write (@p0, @p1...).
-    Sub Exec(sql As String, ParamArray values() As Object)
-        Dim q As New Req()
-        For i As Integer = 0 To values.Length - 1
-            q.Params("p" & i) = If(values(i) Is Nothing, DBNull.Value, values(i))
-        Next
-        Wr(q, sql)
-    End Sub
-
     ' The read reply of rows built in VB.
     Function Answer(cols As List(Of String), rows As List(Of String())) As String
         LastRows = rows.Count
