@@ -202,12 +202,18 @@ Public Module Core
         Return Nothing
     End Function
 
-    ' Runs a parameterised SELECT (@p0, @p1... = values) and gives its rows as text ("" for null).
-    Function Query(sql As String, ParamArray values() As Object) As List(Of Dictionary(Of String, String))
+    ' A request whose parameters @p0, @p1... are the values (Nothing = null).
+    Function Valores(values() As Object) As Req
         Dim q As New Req()
         For i As Integer = 0 To values.Length - 1
             q.Params("p" & i) = If(values(i) Is Nothing, DBNull.Value, values(i))
         Next
+        Return q
+    End Function
+
+    ' Runs a parameterised SELECT (@p0, @p1... = values) and gives its rows as text ("" for null).
+    Function Query(sql As String, ParamArray values() As Object) As List(Of Dictionary(Of String, String))
+        Dim q As Req = Valores(values)
         Dim list As New List(Of Dictionary(Of String, String))
         Using cmd As SqliteCommand = MakeCommand(q, sql)
             Using rd As SqliteDataReader = cmd.ExecuteReader()
@@ -225,10 +231,7 @@ Public Module Core
 
     ' Runs a parameterised write (@p0, @p1...).
     Sub Exec(sql As String, ParamArray values() As Object)
-        Dim q As New Req()
-        For i As Integer = 0 To values.Length - 1
-            q.Params("p" & i) = If(values(i) Is Nothing, DBNull.Value, values(i))
-        Next
+        Dim q As Req = Valores(values)
         Wr(q, sql)
     End Sub
 End Module

@@ -190,20 +190,7 @@ Public Module Server
     ' opfile.php: nfile + bfile stores the text under the name (names match case-insensitively);
     ' nfile alone answers the stored text bare, "" when absent.
     Function FileCall(r As Req) As String
-        Dim name As String = If(r.Raw("nfile"), "")
-        If r.Raw("bfile") IsNot Nothing Then
-            Dim w As New Req()
-            w.Params("n") = name
-            w.Params("t") = r.Raw("bfile")
-            Wr(w, "INSERT OR REPLACE INTO archivo(nombre, contenido) VALUES (@n, @t)")
-            Console.WriteLine(Now.ToString("HH:mm:ss") & " opfile store " & name & " (" & r.Raw("bfile").Length & " chars)")
-            Return WriteReply("0")
-        End If
-        Dim q As New Req()
-        q.Params("n") = name
-        Dim text As String = Scalar(q, "SELECT contenido FROM archivo WHERE nombre = @n")
-        Console.WriteLine(Now.ToString("HH:mm:ss") & " opfile read " & name & " (" & If(text = "", "absent", text.Length & " chars") & ")")
-        Return text
+        Return StoreOrRead("opfile", "archivo", "nombre", "contenido", If(r.Raw("nfile"), ""), r.Raw("bfile"))
     End Function
 
     ' ophuella.php: idusu + binhuella stores a template, idusu alone reads it; a leading
@@ -211,18 +198,21 @@ Public Module Server
     Function FingerprintCall(r As Req) As String
         Dim key As String = If(r.Raw("idusu"), "")
         If key.StartsWith("huella_") Then key = key.Substring(7)
-        If r.Raw("binhuella") IsNot Nothing Then
-            Dim w As New Req()
-            w.Params("k") = key
-            w.Params("t") = r.Raw("binhuella")
-            Wr(w, "INSERT OR REPLACE INTO huella(idusu, plantilla) VALUES (@k, @t)")
-            Console.WriteLine(Now.ToString("HH:mm:ss") & " ophuella store " & key & " (" & r.Raw("binhuella").Length & " chars)")
-            Return WriteReply("0")
-        End If
+        Return StoreOrRead("ophuella", "huella", "idusu", "plantilla", key, r.Raw("binhuella"))
+    End Function
+
+    ' Stores text under key in table (when text is given) or answers the stored text bare.
+    Function StoreOrRead(label As String, table As String, keyCol As String, textCol As String, key As String, text As String) As String
         Dim q As New Req()
         q.Params("k") = key
-        Dim text As String = Scalar(q, "SELECT plantilla FROM huella WHERE idusu = @k")
-        Console.WriteLine(Now.ToString("HH:mm:ss") & " ophuella read " & key & " (" & If(text = "", "absent", text.Length & " chars") & ")")
-        Return text
+        If text IsNot Nothing Then
+            q.Params("t") = text
+            Wr(q, "INSERT OR REPLACE INTO " & table & "(" & keyCol & ", " & textCol & ") VALUES (@k, @t)")
+            Console.WriteLine(Now.ToString("HH:mm:ss") & " " & label & " store " & key & " (" & text.Length & " chars)")
+            Return WriteReply("0")
+        End If
+        Dim stored As String = Scalar(q, "SELECT " & textCol & " FROM " & table & " WHERE " & keyCol & " = @k")
+        Console.WriteLine(Now.ToString("HH:mm:ss") & " " & label & " read " & key & " (" & If(stored = "", "absent", stored.Length & " chars") & ")")
+        Return stored
     End Function
 End Module
