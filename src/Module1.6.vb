@@ -68,6 +68,18 @@ Partial Module Module1
     End Sub
 
     ''' <summary>
+    ''' Removes row i of a grid; a row bound to a table goes with its data row (Mono's RemoveAt
+    ''' leaves the data row, and the grid then shows it in place of another). The current cell is
+    ''' let go first: Mono moves it into the row that takes the removed one's place and writes the
+    ''' text being edited into that row.
+    ''' </summary>
+    Public Sub QuitarFila(ByVal dgv As DataGridView, ByVal i As Integer)
+        Dim vista As DataRowView = TryCast(dgv.Rows(i).DataBoundItem, DataRowView)
+        dgv.CurrentCell = Nothing
+        If vista Is Nothing Then dgv.Rows.RemoveAt(i) Else vista.Delete()
+    End Sub
+
+    ''' <summary>
     ''' Makes sure the daily attendance has a row per worker and date of the range before a report.
     ''' </summary>
     Public Sub agregarfechadias(ByVal f1 As Date, ByVal f2 As Date)

@@ -1,4 +1,4 @@
-Partial Module Module1
+﻿Partial Module Module1
     Public inimsg As DateTime
     Public mINI As New cIniArray
     Public diccionario As String = "`^¨Ç;<>?@$-AaBbCcDdEeFfGgHhIiJjKkLlMmNnOoPpQqRrSsTtUuVvWwXxYyZz1234567890#!_.+`^¨Ç"
@@ -172,10 +172,12 @@ Partial Module Module1
 
     End Sub
 
-    Public Sub llenarcbodatagrid_id(dt2 As DataTable, cbox As DataGridViewComboBoxCell, display As String, value As String, Optional blank As Boolean = True, Optional blankval As String = "1", Optional blankdisplay As String = "Seleccione")
+    Public Sub llenarcbodatagrid_id(dt2 As DataTable, ByRef cbox As DataGridViewComboBoxCell, display As String, value As String, Optional blank As Boolean = True, Optional blankval As String = "1", Optional blankdisplay As String = "Seleccione")
         If cbox.Items.Count > 1 Then
             Exit Sub
         End If
+        ' The caller's cell becomes one that shows the name and stores the code under Mono too.
+        If TypeOf cbox IsNot CeldaComboLista Then cbox = New CeldaComboLista With {.FlatStyle = cbox.FlatStyle}
 
         Dim fila = dt2.NewRow()
         If dt2.Columns.Count > 1 Then

@@ -174,7 +174,7 @@ Partial Public Class RTEvents
         ' removed locally without reloading the list.
         ejecutarcomandows("contratos.delcontato&val1=" & DataGridView1.CurrentRow.Cells.Item("codcontrato").Value.ToString, "view")
         MsgBox("Datos eliminados", MsgBoxStyle.Information, Title)
-        Me.DataGridView1.Rows.RemoveAt(Me.DataGridView1.CurrentRow.Index)
+        QuitarFila(Me.DataGridView1, Me.DataGridView1.CurrentRow.Index)
     End Sub
 
     Private Sub btnguardarcontrato_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnguardarcontrato.Click

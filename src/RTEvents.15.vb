@@ -203,9 +203,8 @@ Partial Public Class RTEvents
             MsgBox("La longitud minima es de 2 carateres", MsgBoxStyle.Exclamation, "Agregando Feriado")
             Exit Sub
         End If
-        ' A non-null SelectedValue means the text matches an entry already loaded in the list, so
-        ' the name counts as repeated.
-        If cbonomjornada.SelectedValue Is Nothing = False Then
+        ' Text that matches an entry already loaded in the list (in any case) counts as repeated.
+        If cbonomjornada.FindStringExact(cbonomjornada.Text) >= 0 Then
             MsgBox("Nombre de jornada repetido", MsgBoxStyle.Exclamation, "Agregar Jornada")
             Exit Sub
         End If

@@ -68,7 +68,7 @@ Partial Public Class RTEvents
                 If DataGridView1.Rows(i).Cells("Nivel2").Value <> "" Then 'y se agregan los valores seleccionados a los grillas
 
                     If Convert.ToInt16(DataGridView1.Rows(i).Cells("Nivel2").Value) < Convert.ToInt16(nivel) Then
-                        DataGridView1.Rows.RemoveAt(i)
+                        QuitarFila(DataGridView1, i)
                     Else
                         DataGridView1.Rows(i).Cells("Nivel").Value = DataGridView1.Rows(i).Cells("Nivel2").Value
                     End If

@@ -450,8 +450,9 @@ Public Class asignarcontrato
             End If
 
             ' Hide keeps the instance alive, so campos and the other fields can still be read
-            ' after the form is gone.
-            Hide()
+            ' after the form is gone; opened modally (the worker grid) it is closed, which ends
+            ' ShowDialog under Mono too.
+            If Modal Then Close() Else Hide()
         End If
 
     End Sub

@@ -5,10 +5,12 @@ Public Class formimagen
     End Sub
     Public Sub cargarimagen()
         ' The path is \\strComputer\Imagen\<idusuario>.jpg, so idusuario must be set before this
-        ' is called. If no file exists, the picture is left as it was and no message is shown.
+        ' is called. If no file exists, no picture is shown and no message either.
+        PictureBox1.Image = Nothing
         If System.IO.File.Exists("\\" & strComputer & "\Imagen\" & idusuario & ".jpg") Then
             Try
-                PictureBox1.Load("\\" & strComputer & "\Imagen\" & idusuario & ".jpg")
+                ' Read through a stream: the image loader does not map the share path under Mono.
+                PictureBox1.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes("\\" & strComputer & "\Imagen\" & idusuario & ".jpg")))
             Catch ex As Exception
                 MsgBox("error:" & ex.Message.ToString, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Firma")
             End Try

@@ -73,6 +73,17 @@ Public Module Ayudas
         Assert.True(visto, GetType(T).Name & " no se mostró")
     End Sub
 
+    ''' <summary>Enters a grid cell, picks texto in its drop-down (Nothing: no pick) and leaves it, as a person does.</summary>
+    Public Sub ElegirEnCelda(ByVal celda As DataGridViewCell, ByVal texto As String)
+        Dim g = celda.DataGridView
+        g.CurrentCell = celda
+        g.BeginEdit(True)
+        Dim combo = CType(g.EditingControl, ComboBox)
+        If texto IsNot Nothing Then combo.SelectedIndex = combo.FindStringExact(texto)
+        g.CurrentCell = g.Rows(celda.RowIndex).Cells.Cast(Of DataGridViewCell).First(Function(x) x.Visible AndAlso x.ColumnIndex <> celda.ColumnIndex)
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>The folder of the repository (tests run from tests/bin/Debug/net48).</summary>
     Public Function Repo() As String
         Return Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))

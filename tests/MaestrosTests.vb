@@ -31,14 +31,15 @@ Public Class MaestrosTests
         Clic(f, "ParametrosDelSistemaToolStripMenuItem_Click")
         Dim c = veltavia.My.MyProject.Forms.configuracion_usu
         c.cbotipconfig.SelectedIndex = 1
-        Fila(c.DataGridView1, "Jornada", jornada).Cells("Marcador").Value = "1"
+        ElegirEnCelda(Fila(c.DataGridView1, "Jornada", jornada).Cells("Marcador"), "Terminal 1")
         nivel = "3"
         Clic(c, "btnsaveconfig_Click")
         nivel = "1"
         Clic(c, "btnsaveconfig_Click")
         c.cbotipconfig.SelectedIndex = 0
         c.cbotipconfig.SelectedIndex = 1
-        Assert.Equal("1", Fila(c.DataGridView1, "Jornada", jornada).Cells("Marcador").Value)
+        Dim celda = Fila(c.DataGridView1, "Jornada", jornada).Cells("Marcador")
+        Assert.Equal({"1", "Terminal 1"}, {celda.Value, celda.FormattedValue})
         Assert.Equal({"Jornada agregada exitosamente", "No tiene privilegios para modificar", "datos Guardados Correctamente"}, Mensajes.ToArray())
     End Sub
 
@@ -167,18 +168,18 @@ Public Class MaestrosTests
         Dim f = Abrir(2)
         Dim g = f.DataGridView1
         Dim nombre = Nuevo("Contrato"), otro = Nuevo("Contrato")
-        Invocar(f, "cbotipplanilla_DropDown", f.cbotipplanilla, EventArgs.Empty)
-        f.cbotipplanilla.SelectedValue = "2"
-        Invocar(f, "cboregpens_DropDown", f.cboregpens, EventArgs.Empty)
-        f.cboregpens.SelectedValue = "3"
-        Invocar(f, "cboregpens_SelectionChangeCommitted", f.cboregpens, EventArgs.Empty)
-        Invocar(f, "cboregsalud_DropDown", f.cboregsalud, EventArgs.Empty)
-        f.cboregsalud.SelectedValue = "1"
-        Invocar(f, "cboregsalud_SelectionChangeCommitted", f.cboregsalud, EventArgs.Empty)
-        f.txtdescripcontrato.Text = nombre
-        Clic(f, "btnagrcontrato_Click")
-        f.txtdescripcontrato.Text = nombre
-        Clic(f, "btnagrcontrato_Click")
+        For Each descripcion In {nombre, Nuevo("Contrato"), nombre}
+            Invocar(f, "cbotipplanilla_DropDown", f.cbotipplanilla, EventArgs.Empty)
+            f.cbotipplanilla.SelectedValue = "2"
+            Invocar(f, "cboregpens_DropDown", f.cboregpens, EventArgs.Empty)
+            f.cboregpens.SelectedValue = "3"
+            Invocar(f, "cboregpens_SelectionChangeCommitted", f.cboregpens, EventArgs.Empty)
+            Invocar(f, "cboregsalud_DropDown", f.cboregsalud, EventArgs.Empty)
+            f.cboregsalud.SelectedValue = "1"
+            Invocar(f, "cboregsalud_SelectionChangeCommitted", f.cboregsalud, EventArgs.Empty)
+            f.txtdescripcontrato.Text = descripcion
+            Clic(f, "btnagrcontrato_Click")
+        Next
         Clic(f, "btnlstcontrato_Click")
         Assert.Equal(1, Cuantas(g, "descripcion", nombre))
         Dim r = Fila(g, "descripcion", nombre)
@@ -199,11 +200,12 @@ Public Class MaestrosTests
         Clic(f, "btnguardarcontrato_Click")
         Clic(f, "btnlstcontrato_Click")
         Assert.Equal("AFP Integra", Fila(g, "descripcion", guardado).Cells("Regn.Pensionario").Value)
-        otro = guardado
         Clic(f, "btnborrarcontrato_Click")
+        Dim quedan = g.Rows.Cast(Of DataGridViewRow).Select(Function(x) x.Cells("descripcion").Value).ToArray()
         Clic(f, "btnlstcontrato_Click")
-        Assert.Null(Fila(g, "descripcion", otro))
-        Assert.Equal({"Contrato agregado exitosamente", "Descripcion de contrato repetida", "Contrato modificado exitosamente",
+        Assert.Equal(g.Rows.Cast(Of DataGridViewRow).Select(Function(x) x.Cells("descripcion").Value).ToArray(), quedan)
+        Assert.Null(Fila(g, "descripcion", guardado))
+        Assert.Equal({"Contrato agregado exitosamente", "Contrato agregado exitosamente", "Descripcion de contrato repetida", "Contrato modificado exitosamente",
                       "Datos guardados", "Datos eliminados"}, Mensajes.ToArray())
 
     End Sub
@@ -250,12 +252,18 @@ Public Class MaestrosTests
         Clic(f, "btnlstlogin_Click")
         Assert.Equal(1, Cuantas(g, "Usuario", usuario))
         Dim r = Fila(g, "Usuario", usuario)
-        Assert.Equal("3", r.Cells("Nivel").Value)
+        Assert.Equal({"3", "Supervisor"}, {r.Cells("Nivel").Value, r.Cells("Nivel").FormattedValue})
+        ElegirEnCelda(r.Cells("Nivel"), "Administrador")
         r.Cells("Usuario").Value = otro
-        r.Cells("Nivel").Value = "2"
         Clic(f, "btnguardarlogin_Click")
         Clic(f, "btnlstlogin_Click")
         Assert.Equal("2", Fila(g, "Usuario", otro).Cells("Nivel").Value)
+        nivel = "2"
+        Clic(f, "btnlstlogin_Click")
+        Assert.DoesNotContain(g.Rows.Cast(Of DataGridViewRow), Function(x) Val(x.Cells("Nivel2").Value) < 2 OrElse x.Cells("Nivel").Value <> x.Cells("Nivel2").Value)
+        Assert.Equal(1, Cuantas(g, "Usuario", otro))
+        nivel = "1"
+        Fila(g, "Usuario", otro)
         Clic(f, "btnborrarlogin_Click")
         Clic(f, "btnlstlogin_Click")
         Assert.Null(Fila(g, "Usuario", otro))
@@ -276,6 +284,13 @@ Public Class MaestrosTests
         Dim codnom = f.cbonomjornada.Text
         Assert.EndsWith("-" & jornada, codnom)
         Clic(f, "btnagjornada_Click")
+        f.cbonomjornada.Text = codnom.ToUpper()
+        Clic(f, "btnagjornada_Click")
+        Dim otra = Nuevo("Turno")
+        f.cbonomjornada.Text = otra
+        Clic(f, "btnagjornada_Click")
+        Assert.EndsWith("-" & otra, f.cbonomjornada.Text)
+        f.cbonomjornada.Text = codnom
         Invocar(f, "cbonomjornadadet_Click", f.cbonomjornadadet, EventArgs.Empty)
         For Each hora In {8, 17, 18}
             f.cbonomjornadadet.SelectedIndex = If(hora = 8, 0, 1)
@@ -296,7 +311,7 @@ Public Class MaestrosTests
         Clic(f, "btnborrarjornada_Click")
         Invocar(f, "cbonomjornada_DropDown", f.cbonomjornada, EventArgs.Empty)
         Assert.DoesNotContain(codnom, CType(f.cbonomjornada.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(x) x("codnom").ToString()))
-        Assert.Equal({"Jornada agregada exitosamente", "Nombre de jornada repetido", "Horario agregado exitosamente", "Horario agregado exitosamente",
+        Assert.Equal({"Jornada agregada exitosamente", "Nombre de jornada repetido", "Nombre de jornada repetido", "Jornada agregada exitosamente", "Horario agregado exitosamente", "Horario agregado exitosamente",
                       "El tipo de jonada que ha seleccionado ya esta en lista", "¿Confirma que desea borrar el tiempo de jornada en seleccion?",
                       "Jornada eliminada exitosamente", "¿Confirma que desea borrar la jornada en seleccion?", "Jornada eliminada exitosamente"}, Mensajes.ToArray())
     End Sub

@@ -140,7 +140,8 @@ Public Class TrabajadoresTests
                                                   d.txtsueldo.Text = "2500"
                                                   d.dtpfcese.Value = Today.AddMonths(10)
                                               End Sub)
-        Clic(f, "btnguardarus_Click")
+        Assert.True(f.Enabled)
+        f.btnguardarus.PerformClick()
         Assert.Equal("2500", Listar(f, t(2)).Cells("Sueldo").Value)
     End Sub
 
@@ -165,6 +166,30 @@ Public Class TrabajadoresTests
                      {r.Cells("Nombre").Value, r.Cells("DNI").Value, r.Cells("Contraseña").Value, r.Cells("Telefono").Value,
                       r.Cells("Correo").Value, r.Cells("Sexo").Value, r.Cells("Fecha Nac.2").Value})
         Assert.Equal({"Datos Actualizados"}, Mensajes.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub LaFirmaSeMuestraDesdeLaCarpetaCompartidaSoloParaSuTrabajador()
+        Dim t = Alta(), otro = Alta()
+        strComputer = "tmp"
+        Directory.CreateDirectory("/tmp/Imagen")
+        Dim foto = Path.Combine("/tmp/Imagen", t(0) & ".jpg")
+        File.Delete(Path.Combine("/tmp/Imagen", otro(0) & ".jpg"))
+        Using b As New Bitmap(30, 20)
+            b.Save(foto, Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim f = Abrir(1)
+        Dim tamanos As New List(Of Size)
+        For Each w In {t, otro}
+            Dim r = Listar(f, w(2))
+            f.DataGridView1.CurrentCell = r.Cells("Firma")
+            Invocar(f, "DataGridView1_CellDoubleClick", f.DataGridView1, New DataGridViewCellEventArgs(r.Cells("Firma").ColumnIndex, r.Index))
+            Dim imagen = veltavia.My.MyProject.Forms.formimagen.PictureBox1.Image
+            tamanos.Add(If(imagen Is Nothing, Size.Empty, imagen.Size))
+        Next
+        File.Delete(foto)
+        Assert.Equal({New Size(30, 20), Size.Empty}, tamanos.ToArray())
+        Assert.Empty(Mensajes)
     End Sub
 
     ''' <summary>The worker's opcionesusu, opened from the first cells of the worker's row.</summary>
@@ -319,18 +344,23 @@ Public Class TrabajadoresTests
         Invocar(f, "cboasigjornada_DropDown", f.cboasigjornada, EventArgs.Empty)
         f.cboasigjornada.SelectedValue = j(0)
         g.CurrentCell = r.Cells(5)
+        g.EndEdit()
         Clic(f, "btntfila_Click")
-        Invocar(f, "EjecutarConversionCelda", r.Index, 6)
-        Assert.IsType(Of DataGridViewComboBoxCell)(r.Cells(6))
-        r.Cells(6).Value = otro(0)
-        Invocar(f, "EjecutarRegresionCelda", r.Index, 6)
-        Assert.IsType(Of DataGridViewTextBoxCell)(r.Cells(6))
-        Assert.Equal(Color.FromArgb(255, 0, 128, 0).ToArgb(), r.Cells(6).Style.BackColor.ToArgb())
-        r.Cells(6).Value = otro(0)
+        Invocar(f, "EjecutarConversionCelda", r.Index, 8)
+        Assert.IsType(Of CeldaComboLista)(r.Cells(8))
+        r.Cells(8).Value = otro(0)
+        Invocar(f, "EjecutarRegresionCelda", r.Index, 8)
+        Assert.IsType(Of DataGridViewTextBoxCell)(r.Cells(8))
+        Assert.Equal(Color.FromArgb(255, 0, 128, 0).ToArgb(), r.Cells(8).Style.BackColor.ToArgb())
+        r.Cells(8).Value = otro(0)
+        Assert.Equal(j(1), r.Cells(6).FormattedValue)
+        ElegirEnCelda(r.Cells(6), otro(1))
+        ElegirEnCelda(r.Cells(7), Nothing)
+        Assert.Equal({otro(0), otro(1)}, {r.Cells(6).Value, r.Cells(6).FormattedValue})
         Clic(f, "btnguardarhorario_Click")
         r = Horario(f, t, 2, 2031)
         Dim dias = Enumerable.Range(3, 28).Select(Function(c) Convert.ToString(r.Cells(c).Value)).ToArray()
-        Assert.Equal(Enumerable.Repeat(j(0), 28).Select(Function(x, i) If(i = 3, otro(0), x)).ToArray(), dias)
+        Assert.Equal(Enumerable.Repeat(j(0), 28).Select(Function(x, i) If(i = 3 OrElse i = 5, otro(0), x)).ToArray(), dias)
         Assert.Equal(tono.ToArgb(), r.Cells(10).Style.BackColor.ToArgb())
         Assert.Equal({"¿Confirma que desea actualizar los registros?", "Datos actualizados"}, Mensajes.ToArray())
     End Sub

@@ -250,11 +250,11 @@ Public Module Methods2
         AddMethod("jornadaxusuario.deljorxus", Function(r) Wr(r, "DELETE FROM jornadaxusuario WHERE substr(fecha, 1, 4) = printf('%04d', @val2) " &
             "AND (CAST(@val1 AS INTEGER) = 13 OR CAST(substr(fecha, 6, 2) AS INTEGER) = CAST(@val1 AS INTEGER)) " &
             "AND codusuario IN (SELECT u.codusuario FROM usuario u WHERE (@usu IS NULL OR u.enrollnumber = @usu)" & LinkFilter("usuemp", "usused", "usuar") & ")"))
-        ' val1 = shift code (or its name); "" = no shift that day.
+        ' val1 = shift code; "" = no shift that day.
         AddMethod("jornadaxusuario.addjorxus", Function(r) Wr(r, "DELETE FROM jornadaxusuario WHERE fecha = isodate(@val3) " &
             "AND codusuario IN (SELECT codusuario FROM usuario WHERE enrollnumber = @val2); " &
             "INSERT INTO jornadaxusuario (codusuario, fecha, codjornada) SELECT codusuario, f, cj FROM (SELECT u.codusuario, isodate(@val3) AS f, " &
-            "COALESCE((SELECT codjornada FROM jornada WHERE CAST(codjornada AS TEXT) = @val1), (SELECT MIN(codjornada) FROM jornada WHERE nombre = @val1)) AS cj " &
+            "(SELECT codjornada FROM jornada WHERE CAST(codjornada AS TEXT) = @val1) AS cj " &
             "FROM usuario u WHERE u.enrollnumber = @val2) WHERE f IS NOT NULL AND cj IS NOT NULL"))
         AddMethod("jornadaxusuario.deljorxus2", Function(r) Wr(r, "DELETE FROM jornadaxusuario WHERE substr(fecha, 1, 4) = printf('%04d', @val1) " &
             "AND codusuario IN (SELECT codusuario FROM usuario WHERE enrollnumber = @val2)"))
