@@ -320,12 +320,6 @@ Partial Public Class RTEvents
             dr.Cells("Empresa").Style.ForeColor = Color.Blue
             dr.Cells("Empresa").Style.Font = New Drawing.Font(DataGridView1.Font, FontStyle.Underline)
 
-            'las filas obtenidas podran ser
-            'rojo=> contrato vencido
-            dr.DefaultCellStyle.BackColor = Color.Red
-            dr.Cells("Observaciones").Value = "| El contrato ha vencido"
-            dr.DefaultCellStyle.BackColor = Color.Orange
-            dr.Cells("Observaciones").Value = "| El contrato esta por vencer"
         Next
 
     End Sub

@@ -52,6 +52,7 @@ Public Class TrabajadoresTests
         Dim r = Listar(f, t(2))
         Assert.Equal({t(0), t(3), "4321", "987654321"}, {r.Cells("Id Trabajador").Value, r.Cells("DNI").Value, r.Cells("Contraseña").Value, r.Cells("Telefono").Value})
         Assert.Equal("1 - Masculino", r.Cells("Sexo").Value)
+        Assert.Equal("", Convert.ToString(r.Cells("Observaciones").Value))
         Assert.Equal({"No ha seleccionado un opcion"}, Mensajes.ToArray())
     End Sub
 
