@@ -287,6 +287,7 @@ sdk1:
                         If Len(valhuella) > 1 Then
                             indhuella = "Si"
                         End If
+                        vidfinge = numdedo.ToString
                         Exit For
                     End If
                 Next

@@ -69,6 +69,23 @@ Public Class LectoresTests
         f.Close()
     End Sub
 
+    <Fact>
+    Public Sub ImportaDelLectorElDedoDeLaHuellaYSinHuellaNoCuenta()
+        Dim a = Math.Max(ObtenerMaximo(creardatatablews("usuarios.listusu"), "enrollnumber"), 0) + 1, b = a + 1
+        Terminal("USER|" & a & "|Dedo" & a & "|1|0|1|", "TMP|" & a & "|2|0|QUJDREVG", "USER|" & b & "|Sin" & b & "|2|0|1|")
+        Dim f = ConLector("chelstmarcadores")
+        f.rdblector.Checked = True
+        Clic(f, "btnlistarusuarios_Click")
+        Assert.Equal(2, f.DataGridView1.Rows(0).Cells("Ind Huella").Value)
+        f.chkallgrid.Checked = True
+        Clic(f, "btnimportusu_Click")
+        f.rdbbd.Checked = True
+        Clic(f, "btnlistarusuarios_Click")
+        Dim filas = {a, b}.Select(Function(n) f.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("Id Trabajador").Value.ToString = n.ToString))
+        Assert.Equal({"2 SI", "0 NO"}, filas.Select(Function(r) r.Cells("Ind Huella").Value.ToString & " " & r.Cells("Huella").Value.ToString))
+        f.Close()
+    End Sub
+
     ''' <summary>A worker entered in the database with a fingerprint, as the add-worker job leaves it.</summary>
     Private Shared Function TrabajadorConHuella(ByVal huella As String) As String
         Dim enroll = New Random().Next(50000, 90000).ToString

@@ -117,7 +117,7 @@ Public Module Methods2
             "COALESCE(nombres, '') AS nombres, COALESCE(asigfam, 0) AS asigfam FROM usuario ORDER BY enrollnumber"))
         AddMethod("usuarios.listusu2", Function(r) Sel(r, "SELECT u.codusuario, u.enrollnumber AS ""Id Trabajador"", COALESCE(u.nombres, '') AS Nombre, COALESCE(u.dni, '') AS DNI, " &
             "COALESCE(u.password, '') AS ""Contraseña"", COALESCE(u.telefono, '') AS Telefono, COALESCE(u.correo, '') AS Correo, COALESCE(t.sueldo, '') AS Sueldo, " &
-            "COALESCE(u.indhuella, '') AS ""Ind Huella"", CASE WHEN COALESCE(u.huellaflag, 0) <> 0 OR EXISTS (SELECT 1 FROM huella h WHERE h.idusu = CAST(u.enrollnumber AS TEXT)) THEN 'SI' ELSE 'NO' END AS Huella, " &
+            "COALESCE(u.indhuella, '') AS ""Ind Huella"", CASE WHEN COALESCE(u.huellaflag, 0) <> 0 OR EXISTS (SELECT 1 FROM huella h WHERE h.idusu = CAST(u.enrollnumber AS TEXT) AND h.plantilla <> '') THEN 'SI' ELSE 'NO' END AS Huella, " &
             Linked("trabajadorxsede", "codsede", "sede", "codsede", "nombre") & " AS Sede, " &
             Linked("trabajadorxarea", "codarea", "area", "codarea", "nombre") & " AS Area, " &
             Linked("trabajadorxempresa", "codempresa", "empresa", "codempresa", "razonsocial") & " AS Empresa, " &
