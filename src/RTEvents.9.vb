@@ -41,8 +41,8 @@ inicio:
 
         Dim param As String = "&val1=" & cod
         param += "&val2=" & IIf(txtagcontr.Text = "", "[nullarg.", txtagcontr.Text)
-        param += "&val3=" & IIf(txthuellabin.Text = "", "1", "2")
-        If txthuellabin.Text = "" Then
+        param += "&val3=" & IIf(txthuellabin.Text = "" Or txthuellabin.Text = "Huella Detectada", "1", "2")
+        If txthuellabin.Text = "" Or txthuellabin.Text = "Huella Detectada" Then
             If MsgBox("No ha ingresado una huella, ¿desea continuar sin huella?", MsgBoxStyle.YesNo, "Agregar Trabajador") = vbNo Then
                 Exit Sub
             End If
@@ -193,6 +193,7 @@ inicio:
 fin:
         MsgBox(msg, vbInformation, "Guardando Datos")
         txtagnomb.Text = "" : txtagdni.Text = "" : txtagcorreo.Text = "" : txtagcontr.Text = "" : cmbIdx.Text = "" : txtagcell.Text = "" : cboagsexo.Text = "" : cboestcivil.Text = "" : txthuellabin.Text = ""
+        rutafirma = ""
         cboempresa.Text = "Todas" : cboagarea.Text = "Todas" : cbosede.Text = "Todas" : dtpagfnac.Value = #9/22/2000#
         Call btnlistarusuarios_Click(sender, e)
     End Sub

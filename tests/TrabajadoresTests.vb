@@ -105,6 +105,30 @@ Public Class TrabajadoresTests
         Assert.Equal("Nombre de usuario repetido", Mensajes.Last())
     End Sub
 
+    <Fact>
+    Public Sub AgregaSinHuellaElPlaceholderYSinLaFirmaDelTrabajadorAnterior()
+        Dim l = Lugares()
+        Dim nombres = {Nuevo("Firmado"), Nuevo("Sin Firma")}
+        Dim f = Abrir(1)
+        rutafirma = Path.Combine(CarpetaNueva(), "firma.jpg")
+        File.WriteAllText(rutafirma, "FIRMA")
+        For Each nombre In nombres
+            f.txtagnomb.Text = nombre
+            f.txtagdni.Text = New Random().Next(10000000, 99999999).ToString
+            Invocar(f, "cboempresa_DropDown", f.cboempresa, EventArgs.Empty)
+            f.cboempresa.SelectedValue = l(1)
+            Invocar(f, "cbosede_DropDown", f.cbosede, EventArgs.Empty)
+            f.cbosede.SelectedValue = l(3)
+            Invocar(f, "cboagarea_DropDown", f.cboagarea, EventArgs.Empty)
+            f.cboagarea.SelectedValue = l(5)
+            Clic(f, "btnagusu_Click")
+        Next
+        Assert.Equal({"NO True", "NO False"}, nombres.Select(Function(n) Listar(f, n)).Select(Function(r) r.Cells("Huella").Value.ToString & " " &
+                     (leerfilews("Firma_" & r.Cells("Id Trabajador").Value.ToString & ".jpg") <> "")))
+        Assert.Equal(2, Mensajes.FindAll(Function(m) m = "No ha ingresado una huella, ¿desea continuar sin huella?").Count)
+        Assert.Contains("No ha seleccionado una firma, ¿desea continuar sin Firma?", Mensajes)
+    End Sub
+
     ''' <summary>Double-clicks the row's cell in columna, marks the picker that opens and accepts it.</summary>
     Private Shared Sub Escoger(Of T As Form)(ByVal f As RTEvents, ByVal r As DataGridViewRow, ByVal columna As String, ByVal marcar As Action(Of T))
         Dim g = f.DataGridView1
