@@ -63,7 +63,7 @@ Public Class editarusu
         Dim afam As String = "0"
         Dim act As String = "0"
 
-        ' Flags travel as the text "1" or "0", not as Boolean.
+        ' Flags travel as the text "1" or "0", not as Boolean; Activo as its estadousuario code, "1" or "2".
         If chkasigfam.Checked = True Then
             afam = "1"
         Else
@@ -73,7 +73,7 @@ Public Class editarusu
         If chkact.Checked = True Then
             act = "1"
         Else
-            act = "0"
+            act = "2"
         End If
         Dim cargo As String = IIf(cbocargo.SelectedIndex < 0 Or cbocargo.Text = "Seleccione", "", cbocargo.SelectedValue)
         ok = RTEvents.guardarusu(codusu, enrollnumber, txtagnomb.Text, txtagdni.Text, txtagcontr.Text, txtagcell.Text, sexo, ecivil, txtagcorreo.Text, dtpagfnac.Value.ToString("dd/MM/yyyy"), cargo, afam, act)
@@ -102,6 +102,7 @@ Public Class editarusu
                     MsgBox("Se cambio la firma correctamente", MsgBoxStyle.Information, "Cambio de imagen")
                 End If
             End If
+            rutafirma = ""
         End If
 
         RTEvents.btnlistarusuarios_Click(sender, e)

@@ -192,6 +192,24 @@ Public Class TrabajadoresTests
         Assert.Equal({"Datos Actualizados"}, Mensajes.ToArray())
     End Sub
 
+    <Fact>
+    Public Sub EditarusuGuardaInactivoYSubeLaFirmaSoloAlTrabajadorQueLaEligio()
+        Dim t = Alta(), u = Alta()
+        Dim firma = Path.Combine(CarpetaNueva(), "firma.jpg")
+        File.WriteAllText(firma, "FIRMA")
+        Dim f = Abrir(1)
+        For Each x In {t, u}
+            Dim r = Listar(f, x(2))
+            EnDialogo(Of editarusu)(Sub() Invocar(f, "DataGridView1_CellDoubleClick", f.DataGridView1, New DataGridViewCellEventArgs(-1, r.Index)),
+                                    Sub(d)
+                                        If x Is t Then rutafirma = firma : d.chkact.Checked = False
+                                        Clic(d, "btnguardarus_Click")
+                                    End Sub)
+        Next
+        Assert.Equal("2", Listar(f, t(2)).Cells("Activo").Value)
+        Assert.Equal({True, False}, {leerfilews("firma_" & t(0) & ".jpg") <> "", leerfilews("firma_" & u(0) & ".jpg") <> ""})
+    End Sub
+
     ''' <summary>The worker's opcionesusu, opened from the first cells of the worker's row.</summary>
     Private Shared Function Opciones(ByVal f As RTEvents, ByVal t As String()) As opcionesusu
         Dim r = Listar(f, t(2))
