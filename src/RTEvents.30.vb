@@ -60,9 +60,9 @@ Partial Public Class RTEvents
                         ' A row whose DNI already appears in the Nombre column is skipped, so a
                         ' user stored on several readers is added only once.
                         If dtusugeenral.Select("Nombre like '%" & dtusulector.Rows(j)("DNI") & "%'").Length = 0 Then
-                            ' Id Trabajador takes the row's position within its own reader, and
+                            ' Id Trabajador takes the user's position in the merged list, and
                             ' every merged user is marked active.
-                            dtusugeenral.Rows.Add(j.ToString, dtusulector.Rows(j)("DNI"), Ind_Huella2, Huella2, dtusulector.Rows(j)("Contraseña"), "Si")
+                            dtusugeenral.Rows.Add(dtusugeenral.Rows.Count.ToString, dtusulector.Rows(j)("DNI"), Ind_Huella2, Huella2, dtusulector.Rows(j)("Contraseña"), "Si")
                         End If
                     Catch ex As Exception
                     End Try

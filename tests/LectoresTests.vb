@@ -58,13 +58,19 @@ Public Class LectoresTests
     End Sub
 
     <Fact>
-    Public Sub OrdenaLosIdsDeLosUsuariosDelLector()
+    Public Sub OrdenaLosIdsDeLosUsuariosDeDosLectores()
         Dim archivo = Terminal("USER|5|Ana|11|0|1|", "USER|9|Bea|22|0|1|")
+        ' The second reader is the seeded "Lector USB" (no ip, port 0), which the stand-in terminal reads from "_0.txt".
+        Dim otro = Path.Combine(Path.GetDirectoryName(archivo), "_0.txt")
+        File.WriteAllLines(otro, {"USER|3|Caro|33|0|1|"})
         Dim f = ConLector("chlstlector")
+        f.chlstlector.SetItemChecked(CType(f.chlstlector.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) r("ip").ToString = ""), True)
         f.cbosincroaccion.SelectedIndex = 6
         Clic(f, "Accion_Click")
-        Dim usuarios = File.ReadAllLines(archivo).Where(Function(l) l.StartsWith("USER|")).ToArray()
-        Assert.Equal({"USER|0|Ana|11|0|1|", "USER|1|Bea|22|0|1|"}, usuarios)
+        For Each lector In {archivo, otro}
+            Dim usuarios = File.ReadAllLines(lector).Where(Function(l) l.StartsWith("USER|")).OrderBy(Function(l) l).ToArray()
+            Assert.Equal({"USER|0|Caro|33|0|1|", "USER|1|Ana|11|0|1|", "USER|2|Bea|22|0|1|"}, usuarios)
+        Next
 
         f.Close()
     End Sub
