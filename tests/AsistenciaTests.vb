@@ -379,6 +379,12 @@ Public Class AsistenciaTests
         Assert.Equal({"¿Confirma que desea procesar la informacion?", "Registros procesados"}, Mensajes.ToArray())
     End Sub
 
+    <Fact>
+    Public Sub MostrarDescuentosListaLaTablaDeDescuentos()
+        Dim f = Abrir(0)
+        EnDialogo(Of preview)(Sub() Clic(f, "btnlstdescuento_Click_1"), Sub(p) Assert.Contains("Faltas", p.dgvpreview.Rows.Cast(Of DataGridViewRow).Select(Function(x) Texto(x, "Descripcion"))))
+    End Sub
+
     ' ---------------------------------------------------------------- R2
 
     <Fact>

@@ -100,6 +100,7 @@ INSERT INTO tipjornada VALUES (1, 'Ingreso'), (2, 'Salida'), (3, 'Inicio_refrige
 INSERT INTO tipcompensacion VALUES (1, 'Uso de horas extras'), (2, 'Compensacion de incumplimiento');
 INSERT INTO tipconfig VALUES (1, 'Marcador por jornada');
 INSERT INTO tipcontrato VALUES (1, 'Plazo indeterminado'), (2, 'Plazo fijo'), (3, 'Tiempo parcial');
+INSERT INTO descuentos VALUES (1, 'Faltas', 100), (2, 'Tardanzas', 100), (3, 'Permisos sin goce', 100);
 INSERT INTO conceptolab VALUES ('0201', 'Asignacion familiar', 10), ('0303', 'Trabajo en horario nocturno', 35),
   ('0605', 'Renta de quinta categoria', 0), ('0607', 'Sistema Nacional de Pensiones', 13),
   ('0608', 'SPP aportacion obligatoria', 10), ('0804', 'EsSalud', 9), ('0810', 'EPS', 2.25),
