@@ -91,7 +91,7 @@ Partial Module Module1
         Catch ex As Exception
             MsgBox("Error" & ex.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Error")
         End Try
-        Return variable
+        Return toone
     End Function
     ''' <summary>
     ''' Returns only what the command writes to standard error; an empty string means it wrote

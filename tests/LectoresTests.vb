@@ -92,6 +92,15 @@ Public Class LectoresTests
         f.Close()
     End Sub
 
+    <Fact>
+    Public Sub InstalarYDesinstalarElServicioSinCmdDicenQueNoSePudo()
+        Dim f = Abrir(0)
+        Clic(f, "InstalarDesinstalarServicioToolStripMenuItem_Click")
+        Clic(f, "DesinstalarServicioToolStripMenuItem_Click")
+        Assert.Equal(5, Mensajes.Count)
+        Assert.Equal("No se pudo instalar el servicio", Mensajes(3))
+    End Sub
+
     ''' <summary>A worker entered in the database with a fingerprint, as the add-worker job leaves it.</summary>
     Private Shared Function TrabajadorConHuella(ByVal huella As String) As String
         Dim enroll = New Random().Next(50000, 90000).ToString
