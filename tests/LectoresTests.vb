@@ -58,15 +58,47 @@ Public Class LectoresTests
     End Sub
 
     <Fact>
-    Public Sub OrdenaLosIdsDeLosUsuariosDelLector()
+    Public Sub OrdenaLosIdsDeLosUsuariosDeDosLectores()
         Dim archivo = Terminal("USER|5|Ana|11|0|1|", "USER|9|Bea|22|0|1|")
+        ' The second reader is the seeded "Lector USB" (no ip, port 0), which the stand-in terminal reads from "_0.txt".
+        Dim otro = Path.Combine(Path.GetDirectoryName(archivo), "_0.txt")
+        File.WriteAllLines(otro, {"USER|3|Caro|33|0|1|"})
         Dim f = ConLector("chlstlector")
+        f.chlstlector.SetItemChecked(CType(f.chlstlector.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) r("ip").ToString = ""), True)
         f.cbosincroaccion.SelectedIndex = 6
         Clic(f, "Accion_Click")
-        Dim usuarios = File.ReadAllLines(archivo).Where(Function(l) l.StartsWith("USER|")).ToArray()
-        Assert.Equal({"USER|0|Ana|11|0|1|", "USER|1|Bea|22|0|1|"}, usuarios)
+        For Each lector In {archivo, otro}
+            Dim usuarios = File.ReadAllLines(lector).Where(Function(l) l.StartsWith("USER|")).OrderBy(Function(l) l).ToArray()
+            Assert.Equal({"USER|0|Caro|33|0|1|", "USER|1|Ana|11|0|1|", "USER|2|Bea|22|0|1|"}, usuarios)
+        Next
 
         f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ImportaDelLectorElDedoDeLaHuellaYSinHuellaNoCuenta()
+        Dim a = Math.Max(ObtenerMaximo(creardatatablews("usuarios.listusu"), "enrollnumber"), 0) + 1, b = a + 1
+        Terminal("USER|" & a & "|Dedo" & a & "|1|0|1|", "TMP|" & a & "|2|0|QUJDREVG", "USER|" & b & "|Sin" & b & "|2|0|1|")
+        Dim f = ConLector("chelstmarcadores")
+        f.rdblector.Checked = True
+        Clic(f, "btnlistarusuarios_Click")
+        Assert.Equal(2, f.DataGridView1.Rows(0).Cells("Ind Huella").Value)
+        f.chkallgrid.Checked = True
+        Clic(f, "btnimportusu_Click")
+        f.rdbbd.Checked = True
+        Clic(f, "btnlistarusuarios_Click")
+        Dim filas = {a, b}.Select(Function(n) f.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("Id Trabajador").Value.ToString = n.ToString))
+        Assert.Equal({"2 SI", "0 NO"}, filas.Select(Function(r) r.Cells("Ind Huella").Value.ToString & " " & r.Cells("Huella").Value.ToString))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub InstalarYDesinstalarElServicioSinCmdDicenQueNoSePudo()
+        Dim f = Abrir(0)
+        Clic(f, "InstalarDesinstalarServicioToolStripMenuItem_Click")
+        Clic(f, "DesinstalarServicioToolStripMenuItem_Click")
+        Assert.Equal(5, Mensajes.Count)
+        Assert.Equal("No se pudo instalar el servicio", Mensajes(3))
     End Sub
 
     ''' <summary>A worker entered in the database with a fingerprint, as the add-worker job leaves it.</summary>

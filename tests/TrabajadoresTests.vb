@@ -52,6 +52,7 @@ Public Class TrabajadoresTests
         Dim r = Listar(f, t(2))
         Assert.Equal({t(0), t(3), "4321", "987654321"}, {r.Cells("Id Trabajador").Value, r.Cells("DNI").Value, r.Cells("Contraseña").Value, r.Cells("Telefono").Value})
         Assert.Equal("1 - Masculino", r.Cells("Sexo").Value)
+        Assert.Equal("", Convert.ToString(r.Cells("Observaciones").Value))
         Assert.Equal({"No ha seleccionado un opcion"}, Mensajes.ToArray())
     End Sub
 
@@ -102,6 +103,30 @@ Public Class TrabajadoresTests
         End Using
         Assert.Equal("No ha seleccionado una firma, ¿desea continuar sin Firma?", Mensajes(0))
         Assert.Equal("Nombre de usuario repetido", Mensajes.Last())
+    End Sub
+
+    <Fact>
+    Public Sub AgregaSinHuellaElPlaceholderYSinLaFirmaDelTrabajadorAnterior()
+        Dim l = Lugares()
+        Dim nombres = {Nuevo("Firmado"), Nuevo("Sin Firma")}
+        Dim f = Abrir(1)
+        rutafirma = Path.Combine(CarpetaNueva(), "firma.jpg")
+        File.WriteAllText(rutafirma, "FIRMA")
+        For Each nombre In nombres
+            f.txtagnomb.Text = nombre
+            f.txtagdni.Text = New Random().Next(10000000, 99999999).ToString
+            Invocar(f, "cboempresa_DropDown", f.cboempresa, EventArgs.Empty)
+            f.cboempresa.SelectedValue = l(1)
+            Invocar(f, "cbosede_DropDown", f.cbosede, EventArgs.Empty)
+            f.cbosede.SelectedValue = l(3)
+            Invocar(f, "cboagarea_DropDown", f.cboagarea, EventArgs.Empty)
+            f.cboagarea.SelectedValue = l(5)
+            Clic(f, "btnagusu_Click")
+        Next
+        Assert.Equal({"NO True", "NO False"}, nombres.Select(Function(n) Listar(f, n)).Select(Function(r) r.Cells("Huella").Value.ToString & " " &
+                     (leerfilews("Firma_" & r.Cells("Id Trabajador").Value.ToString & ".jpg") <> "")))
+        Assert.Equal(2, Mensajes.FindAll(Function(m) m = "No ha ingresado una huella, ¿desea continuar sin huella?").Count)
+        Assert.Contains("No ha seleccionado una firma, ¿desea continuar sin Firma?", Mensajes)
     End Sub
 
     ''' <summary>Double-clicks the row's cell in columna, marks the picker that opens and accepts it.</summary>
@@ -190,6 +215,25 @@ Public Class TrabajadoresTests
         File.Delete(foto)
         Assert.Equal({New Size(30, 20), Size.Empty}, tamanos.ToArray())
         Assert.Empty(Mensajes)
+    End Sub
+
+    <Fact>
+    Public Sub EditarusuGuardaInactivoYSubeLaFirmaSoloAlTrabajadorQueLaEligio()
+        Dim t = Alta(), u = Alta()
+        Dim firma = Path.Combine(CarpetaNueva(), "firma.jpg")
+        File.WriteAllText(firma, "FIRMA")
+        Dim f = Abrir(1)
+        For Each x In {t, u}
+            Dim r = Listar(f, x(2))
+            EnDialogo(Of editarusu)(Sub() Invocar(f, "DataGridView1_CellDoubleClick", f.DataGridView1, New DataGridViewCellEventArgs(-1, r.Index)),
+                                    Sub(d)
+                                        If x Is t Then rutafirma = firma : d.chkact.Checked = False
+                                        Clic(d, "btnguardarus_Click")
+                                    End Sub)
+        Next
+        Dim activo = Listar(f, t(2)).Cells("Activo")
+        Assert.Equal({"2", "Cesado"}, {activo.Value, activo.FormattedValue})
+        Assert.Equal({True, False}, {leerfilews("firma_" & t(0) & ".jpg") <> "", leerfilews("firma_" & u(0) & ".jpg") <> ""})
     End Sub
 
     ''' <summary>The worker's opcionesusu, opened from the first cells of the worker's row.</summary>
