@@ -73,6 +73,17 @@ Public Module Ayudas
         Assert.True(visto, GetType(T).Name & " no se mostró")
     End Sub
 
+    ''' <summary>Picks payroll 2, pension 3 and health 1 in the contract combos of a form (RTEvents or asignarcontrato).</summary>
+    Public Sub ElegirRegimenes(ByVal frm As Form)
+        For Each eleccion In {"cbotipplanilla=2", "cboregpens=3", "cboregsalud=1"}
+            Dim nombre = eleccion.Split("="c)(0)
+            Dim combo As ComboBox = Campo(frm, nombre)
+            Invocar(frm, nombre & "_DropDown", combo, EventArgs.Empty)
+            combo.SelectedValue = eleccion.Split("="c)(1)
+            If nombre <> "cbotipplanilla" Then Invocar(frm, nombre & "_SelectionChangeCommitted", combo, EventArgs.Empty)
+        Next
+    End Sub
+
     ''' <summary>Enters a grid cell, picks texto in its drop-down (Nothing: no pick) and leaves it, as a person does.</summary>
     Public Sub ElegirEnCelda(ByVal celda As DataGridViewCell, ByVal texto As String)
         Dim g = celda.DataGridView

@@ -169,14 +169,7 @@ Public Class MaestrosTests
         Dim g = f.DataGridView1
         Dim nombre = Nuevo("Contrato"), otro = Nuevo("Contrato")
         For Each descripcion In {nombre, Nuevo("Contrato"), nombre}
-            Invocar(f, "cbotipplanilla_DropDown", f.cbotipplanilla, EventArgs.Empty)
-            f.cbotipplanilla.SelectedValue = "2"
-            Invocar(f, "cboregpens_DropDown", f.cboregpens, EventArgs.Empty)
-            f.cboregpens.SelectedValue = "3"
-            Invocar(f, "cboregpens_SelectionChangeCommitted", f.cboregpens, EventArgs.Empty)
-            Invocar(f, "cboregsalud_DropDown", f.cboregsalud, EventArgs.Empty)
-            f.cboregsalud.SelectedValue = "1"
-            Invocar(f, "cboregsalud_SelectionChangeCommitted", f.cboregsalud, EventArgs.Empty)
+            ElegirRegimenes(f)
             f.txtdescripcontrato.Text = descripcion
             Clic(f, "btnagrcontrato_Click")
         Next

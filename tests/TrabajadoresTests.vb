@@ -56,6 +56,16 @@ Public Class TrabajadoresTests
         Assert.Equal({"No ha seleccionado un opcion"}, Mensajes.ToArray())
     End Sub
 
+    ''' <summary>Picks the company, site and area of Lugares in the add-worker panel.</summary>
+    Private Shared Sub ElegirLugares(ByVal f As RTEvents, ByVal l As String())
+        Invocar(f, "cboempresa_DropDown", f.cboempresa, EventArgs.Empty)
+        f.cboempresa.SelectedValue = l(1)
+        Invocar(f, "cbosede_DropDown", f.cbosede, EventArgs.Empty)
+        f.cbosede.SelectedValue = l(3)
+        Invocar(f, "cboagarea_DropDown", f.cboagarea, EventArgs.Empty)
+        f.cboagarea.SelectedValue = l(5)
+    End Sub
+
     <Fact>
     Public Sub AgregaUnTrabajadorConContratoNuevoYHuella()
         Dim l = Lugares()
@@ -64,12 +74,7 @@ Public Class TrabajadoresTests
         f.txtagnomb.Text = nombre
         f.txtagdni.Text = dni
         f.txthuellabin.Text = "SHVlbGxhIGRlIHBydWViYQ=="
-        Invocar(f, "cboempresa_DropDown", f.cboempresa, EventArgs.Empty)
-        f.cboempresa.SelectedValue = l(1)
-        Invocar(f, "cbosede_DropDown", f.cbosede, EventArgs.Empty)
-        f.cbosede.SelectedValue = l(3)
-        Invocar(f, "cboagarea_DropDown", f.cboagarea, EventArgs.Empty)
-        f.cboagarea.SelectedValue = l(5)
+        ElegirLugares(f, l)
         Clic(f, "asignarcontrato_Click")
         Dim a = veltavia.My.MyProject.Forms.asignarcontrato
         Invocar(a, "cbocategoria_DropDown", a.cbocategoria, EventArgs.Empty)
@@ -78,14 +83,7 @@ Public Class TrabajadoresTests
         a.cbocontrato.SelectedValue = 0
         Invocar(a, "cbocontrato_SelectionChangeCommitted", a.cbocontrato, EventArgs.Empty)
         a.txtdesccontrato.Text = contrato
-        Invocar(a, "cbotipplanilla_DropDown", a.cbotipplanilla, EventArgs.Empty)
-        a.cbotipplanilla.SelectedValue = "2"
-        Invocar(a, "cboregpens_DropDown", a.cboregpens, EventArgs.Empty)
-        a.cboregpens.SelectedValue = "3"
-        Invocar(a, "cboregpens_SelectionChangeCommitted", a.cboregpens, EventArgs.Empty)
-        Invocar(a, "cboregsalud_DropDown", a.cboregsalud, EventArgs.Empty)
-        a.cboregsalud.SelectedValue = "1"
-        Invocar(a, "cboregsalud_SelectionChangeCommitted", a.cboregsalud, EventArgs.Empty)
+        ElegirRegimenes(a)
         a.dtpfingreso.Value = Today.AddMonths(-1)
         a.dtpfcese.Value = Today.AddMonths(11)
         a.txtsueldo.Text = "1500"
@@ -115,12 +113,7 @@ Public Class TrabajadoresTests
         For Each nombre In nombres
             f.txtagnomb.Text = nombre
             f.txtagdni.Text = New Random().Next(10000000, 99999999).ToString
-            Invocar(f, "cboempresa_DropDown", f.cboempresa, EventArgs.Empty)
-            f.cboempresa.SelectedValue = l(1)
-            Invocar(f, "cbosede_DropDown", f.cbosede, EventArgs.Empty)
-            f.cbosede.SelectedValue = l(3)
-            Invocar(f, "cboagarea_DropDown", f.cboagarea, EventArgs.Empty)
-            f.cboagarea.SelectedValue = l(5)
+            ElegirLugares(f, l)
             Clic(f, "btnagusu_Click")
         Next
         Assert.Equal({"NO True", "NO False"}, nombres.Select(Function(n) Listar(f, n)).Select(Function(r) r.Cells("Huella").Value.ToString & " " &
