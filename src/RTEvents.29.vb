@@ -281,6 +281,13 @@ Partial Public Class RTEvents
         lblfecha.Text = CType(e.Context, System.Enum).ToString
     End Sub
 
+    ' A value the program sets in the cell being edited, with nothing typed, is shown in its editor;
+    ' under Mono the editor's old text would otherwise be written back when the cell is left.
+    Private Sub DataGridView1_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
+        Dim c = DataGridView1.CurrentCell
+        If c IsNot Nothing AndAlso c.RowIndex = e.RowIndex AndAlso c.ColumnIndex = e.ColumnIndex AndAlso DataGridView1.IsCurrentCellInEditMode AndAlso Not DataGridView1.IsCurrentCellDirty Then DataGridView1.RefreshEdit()
+    End Sub
+
     Private Sub btndescargarreg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btndescargarreg.Click
 
 

@@ -178,6 +178,7 @@ Public Class MaestrosTests
         Dim r = Fila(g, "descripcion", nombre)
         Assert.Equal({"AFP Integra", "Obreros", "EsSalud", "9"},
                      {r.Cells("Regn.Pensionario").Value, r.Cells("Tip.Planilla").Value, r.Cells("Regn.Salud").Value, r.Cells("Aport.Salud").Value})
+        g.BeginEdit(True)
         EnDialogo(Of frmeditcontrato)(
             Sub() Invocar(f, "DataGridView1_CellDoubleClick", g, New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, r.Index)),
             Sub(d)
@@ -186,6 +187,8 @@ Public Class MaestrosTests
                 Clic(d, "btnaceptar_Click")
             End Sub)
         Assert.Contains("Contrato modificado exitosamente", Mensajes)
+        g.CurrentCell = g.Rows(If(r.Index = 0, 1, 0)).Cells("descripcion")
+        Assert.Equal(otro, r.Cells("descripcion").Value)
         Clic(f, "btnlstcontrato_Click")
         Assert.Equal("AFP Integra", Fila(g, "descripcion", otro).Cells("Regn.Pensionario").Value)
         Dim guardado = Nuevo("Contrato")

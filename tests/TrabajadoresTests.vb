@@ -381,7 +381,7 @@ Public Class TrabajadoresTests
         Invocar(f, "cboasigjornada_DropDown", f.cboasigjornada, EventArgs.Empty)
         f.cboasigjornada.SelectedValue = j(0)
         g.CurrentCell = r.Cells(5)
-        g.EndEdit()
+        g.BeginEdit(True)
         Clic(f, "btntfila_Click")
         Invocar(f, "EjecutarConversionCelda", r.Index, 8)
         Assert.IsType(Of CeldaComboLista)(r.Cells(8))
