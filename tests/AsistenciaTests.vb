@@ -136,13 +136,6 @@ Public Class AsistenciaTests
         Return f.DataGridView1
     End Function
 
-    ''' <summary>The first row whose cell in columna holds valor, made the current row.</summary>
-    Private Shared Function Fila(ByVal g As DataGridView, ByVal columna As String, ByVal valor As String) As DataGridViewRow
-        Dim r = g.Rows.Cast(Of DataGridViewRow).First(Function(x) Convert.ToString(x.Cells(columna).Value) = valor)
-        g.CurrentCell = r.Cells(columna)
-        Return r
-    End Function
-
     Private Shared Function Texto(ByVal r As DataGridViewRow, ByVal columna As String) As String
         Return Convert.ToString(r.Cells(columna).Value)
     End Function

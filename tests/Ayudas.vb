@@ -182,6 +182,13 @@ Public MustInherit Class PruebaUi
         Return prefijo & " " & Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
 
+    ''' <summary>The first row whose cell in columna holds valor, made the current row; Nothing if none.</summary>
+    Protected Shared Function Fila(ByVal g As DataGridView, ByVal columna As String, ByVal valor As String) As DataGridViewRow
+        Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) Convert.ToString(x.Cells(columna).Value) = valor)
+        If r IsNot Nothing Then g.CurrentCell = r.Cells(columna)
+        Return r
+    End Function
+
     ''' <summary>A new empty folder for what a test writes.</summary>
     Protected Shared Function CarpetaNueva() As String
         Dim d = Path.Combine(Path.GetTempPath(), "veltavia-" & Guid.NewGuid().ToString("N"))

@@ -11,13 +11,6 @@ Public Class MaestrosTests
         MyBase.New(servidor)
     End Sub
 
-    ''' <summary>The first row whose cell in columna holds valor, made the current row; Nothing if none.</summary>
-    Private Shared Function Fila(ByVal g As DataGridView, ByVal columna As String, ByVal valor As String) As DataGridViewRow
-        Dim r = g.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(x) Convert.ToString(x.Cells(columna).Value) = valor)
-        If r IsNot Nothing Then g.CurrentCell = r.Cells(columna)
-        Return r
-    End Function
-
     Private Shared Function Cuantas(ByVal g As DataGridView, ByVal columna As String, ByVal valor As String) As Integer
         Return g.Rows.Cast(Of DataGridViewRow).Count(Function(x) Convert.ToString(x.Cells(columna).Value) = valor)
     End Function
