@@ -16,6 +16,10 @@ Partial Module Module1
             Exit Sub
         End If
 
+        Dim oExcel As Excel.Application = Nothing
+        Dim oLibro As Excel.Workbook = Nothing
+        Dim oHoja As Excel.Worksheet = Nothing
+
         Try
             ' With no columns this throws, and the outer catch then shows the spreadsheet-engine
             ' message.
@@ -38,11 +42,11 @@ Partial Module Module1
             ' Passed for the optional template argument, so Workbooks.Add creates a default
             ' workbook.
             misValue = System.Reflection.Missing.Value
-            Dim oExcel As New Excel.Application
-            Dim oLibro As Excel.Workbook = oExcel.Workbooks.Add(misValue)
+            oExcel = New Excel.Application
+            oLibro = oExcel.Workbooks.Add(misValue)
             ' Looked up by name, so the new workbook must contain a sheet called "hoja1", or the
             ' outer catch fires.
-            Dim oHoja As Excel.Worksheet = oLibro.Sheets("hoja1")
+            oHoja = oLibro.Sheets("hoja1")
             ' Gridlines are hidden so that only the drawn borders outline each slip.
             oExcel.ActiveWindow.DisplayGridlines = False
 
@@ -260,15 +264,34 @@ Partial Module Module1
                 MsgBox("Archivo Guardado en " & rutaxls)
 
             Catch ex As Exception
-
+                cerrarExcel(oExcel, oLibro, oHoja)
+                MsgBox("No se pudo guardar el archivo en " & rutaxls & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, Title)
             End Try
 
         Catch ex As Exception
             ' Catches any failure above, not only a missing Excel install. Bad column counts, a
             ' missing "hoja1" sheet or too few rows all end here.
+            cerrarExcel(oExcel, oLibro, oHoja)
             MsgBox("No se encuentra un motor de hoja de calculo para poder realizar la exportacion", MsgBoxStyle.Exclamation, Title)
         End Try
 
+    End Sub
+
+    Private Sub cerrarExcel(ByVal oExcel As Excel.Application, ByVal oLibro As Excel.Workbook, ByVal oHoja As Excel.Worksheet)
+        Try
+            If oLibro IsNot Nothing Then oLibro.Close(False)
+        Catch ex As Exception
+        End Try
+        Try
+            If oExcel IsNot Nothing Then oExcel.Quit()
+        Catch ex As Exception
+        End Try
+        Try
+            If oHoja IsNot Nothing Then releaseObject(oHoja)
+            If oLibro IsNot Nothing Then releaseObject(oLibro)
+            If oExcel IsNot Nothing Then releaseObject(oExcel)
+        Catch ex As Exception
+        End Try
     End Sub
 
 End Module
