@@ -35,7 +35,7 @@ Partial Module Module1
                 cellvalue = ""
                 Exit Select
         End Select
-        If Not IsDBNull(dtcell) And Not dtcell = cellvalue Then
+        If Not IsDBNull(dtcell) AndAlso Not dtcell = cellvalue Then
             Try
                 cellvalue = dtcell
             Catch e As Exception
@@ -85,7 +85,6 @@ Partial Module Module1
         variable = ""
         Try
             Dim comando As Object = "cmd.exe /C"
-            Shell(comando & cmando, AppWinStyle.MinimizedFocus)
             variable = Shell(comando & cmando, AppWinStyle.MinimizedFocus)
             toone = True
         Catch ex As Exception
@@ -112,6 +111,7 @@ Partial Module Module1
         processConsole.StartInfo.RedirectStandardError = True
         ' Iniciamos el proceso:
         processConsole.Start()
+        processConsole.BeginOutputReadLine()
 
         ' Standard error is read before WaitForExit so the child cannot block on a full error pipe
         ' while this thread waits.
@@ -178,6 +178,7 @@ Partial Module Module1
             procesomail.StartInfo.RedirectStandardOutput = True
             procesomail.StartInfo.RedirectStandardError = True
             procesomail.Start()
+            procesomail.BeginOutputReadLine()
             salida1 = procesomail.StandardError.ReadToEnd
             procesomail.WaitForExit()
         End Using
@@ -210,21 +211,27 @@ Partial Module Module1
         streamReader = New StreamReader(folder & "\log\efnlog_e" & file)
         line = Nothing
         line = streamReader.ReadLine()
-        Do Until line = Nothing
+        Do Until line Is Nothing
             allLines.Add(line)
             line = streamReader.ReadLine()
         Loop
         streamReader.Close()
+        If allLines.Count = 0 Then
+            Return output
+        End If
 
         For ic = 0 To allLines.Item(0).Split({Nothing, CChar(delimiter)}).Length - 1
             output.Columns.Add(ic.ToString())
+        Next
+        For Each fila As String In allLines
+            output.Rows.Add(fila.Split({Nothing, CChar(delimiter)}))
         Next
         Return output
     End Function
     Function datatable_from_csv_odbc(folder As String, file As String, Optional delimiter As String = ";") As DataTable
         Dim output As New DataTable
         Dim sConnectionString As String
-        sConnectionString = "Driver={Microsoft Text Driver (*.txt; *.csv)};Dbq=" & folder & ";Extended Properties=""Text;HDR=No;FMT=Delimited(" & "a" & ")"""
+        sConnectionString = "Driver={Microsoft Text Driver (*.txt; *.csv)};Dbq=" & folder & ";Extended Properties=""Text;HDR=No;FMT=Delimited(" & delimiter & ")"""
         Using objConn = New OdbcConnection(sConnectionString.Trim)
             Using myDataAdapter As New System.Data.Odbc.OdbcDataAdapter("SELECT * FROM [" & Replace(file, "]", "") & "]", objConn)
                 myDataAdapter.Fill(output)
@@ -303,6 +310,7 @@ Partial Module Module1
                 End With
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Title)
         End Try
     End Sub
 
@@ -310,11 +318,13 @@ Partial Module Module1
     ''' Only visible columns are written. The header goes in row 1, and grid row i goes in row i+2.
     ''' </summary>
     Public Sub Guardarcomo(dgv As DataGridView, ruta1 As String)
+        Dim exapp As Microsoft.Office.Interop.Excel.ApplicationClass = Nothing
+        Dim exbook As Microsoft.Office.Interop.Excel.Workbook = Nothing
         Try
             Dim colcont As Integer = 0
             Dim opt = Type.Missing
-            Dim exapp = New Microsoft.Office.Interop.Excel.ApplicationClass()
-            Dim exbook As Microsoft.Office.Interop.Excel.Workbook = exapp.Workbooks.Add(opt)
+            exapp = New Microsoft.Office.Interop.Excel.ApplicationClass()
+            exbook = exapp.Workbooks.Add(opt)
             Dim exsheet As Microsoft.Office.Interop.Excel.Worksheet = exbook.Sheets("hoja1")
 
             For Each opc As DataGridViewColumn In dgv.Columns
@@ -342,8 +352,13 @@ Partial Module Module1
                 releaseObject(exsheet)
                 MsgBox("Archivo Guardado en " & ruta1, MsgBoxStyle.Information, Title)
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical, Title)
+                releaseObject(exsheet)
+                releaseObject(exbook)
+                releaseObject(exapp)
             End Try
         Catch ex As Exception
+            cerrarExcel(exapp, exbook, Nothing)
             MsgBox("No se encuentra un motor de hoja de calculo para poder realizar la exportacion", MsgBoxStyle.Critical, Title)
         End Try
 
@@ -353,11 +368,13 @@ Partial Module Module1
     ''' 5.
     ''' </summary>
     Public Sub Guardarcomotemp(dgv As DataGridView, ruta1 As String, Optional nombre As String = "", Optional dni As String = "", Optional cargo As String = "", Optional addcolor As Boolean = False)
+        Dim exapp As Microsoft.Office.Interop.Excel.ApplicationClass = Nothing
+        Dim exbook As Microsoft.Office.Interop.Excel.Workbook = Nothing
         Try
             Dim colcont As Integer = 0
             Dim opt = Type.Missing
-            Dim exapp = New Microsoft.Office.Interop.Excel.ApplicationClass()
-            Dim exbook As Microsoft.Office.Interop.Excel.Workbook = exapp.Workbooks.Add(opt)
+            exapp = New Microsoft.Office.Interop.Excel.ApplicationClass()
+            exbook = exapp.Workbooks.Add(opt)
             Dim exsheet As Microsoft.Office.Interop.Excel.Worksheet = exbook.Sheets("hoja1")
             exsheet.Cells(1, 1) = "Nombre"
             exsheet.Cells(1, 1).Font.Bold = True
@@ -399,8 +416,13 @@ Partial Module Module1
                 releaseObject(exsheet)
                 MsgBox("Archivo Guardado en " & ruta1, MsgBoxStyle.Information, Title)
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical, Title)
+                releaseObject(exsheet)
+                releaseObject(exbook)
+                releaseObject(exapp)
             End Try
         Catch ex As Exception
+            cerrarExcel(exapp, exbook, Nothing)
             MsgBox("No se encuentra un motor de hoja de calculo para poder realizar la exportacion", MsgBoxStyle.Critical, Title)
         End Try
 
