@@ -9,6 +9,9 @@ Partial Module Module1
     ''' </summary>
     Sub MintrabGuardarcomo(ByVal dgv As DataGridView, ruc As String, empresa As String, fech As String, ruta1 As String)
         Dim contadorf As Integer
+        Dim MiAppExcel As Microsoft.Office.Interop.Excel.Application = Nothing
+        Dim MiLibro As Microsoft.Office.Interop.Excel.Workbook = Nothing
+        Dim MiHoja As Microsoft.Office.Interop.Excel.Worksheet = Nothing
 
 
         Try
@@ -23,9 +26,7 @@ Partial Module Module1
             SelectOpt = Reflection.Missing.Value
 
             'Creo el libro para Excel
-            Dim MiAppExcel As New Microsoft.Office.Interop.Excel.Application
-            Dim MiLibro As Microsoft.Office.Interop.Excel.Workbook
-            Dim MiHoja As Microsoft.Office.Interop.Excel.Worksheet
+            MiAppExcel = New Microsoft.Office.Interop.Excel.Application
 
             'Creo la instancia 
             MiLibro = MiAppExcel.Workbooks.Add(SelectOpt)
@@ -82,7 +83,7 @@ Partial Module Module1
                 End If
             Next
 
-            ' Any error while saving or releasing ends here with no message. The outer message
+            ' Any error while saving or releasing is reported here and Excel is closed. The outer message
             ' only follows failures before this point.
             Try
                 MiAppExcel.Visible = True
@@ -96,11 +97,14 @@ Partial Module Module1
 
                 MsgBox("Archivo Guardado en " & ruta1, MsgBoxStyle.Information, Title)
             Catch ex As Exception
+                MsgBox("No se pudo guardar el archivo en " & ruta1 & ": " & ex.Message, MsgBoxStyle.Exclamation, Title)
+                cerrarExcel(MiAppExcel, MiLibro, MiHoja)
             End Try
         Catch ex As Exception
             ' Shown for any failure while creating or filling the sheet, not only when Excel is
             ' absent.
-            MsgBox("No se encuentra un motor de hoja de calculo para poder realizar la exportacion", CType(14, MsgBoxStyle), Title)
+            MsgBox("No se encuentra un motor de hoja de calculo para poder realizar la exportacion", MsgBoxStyle.Exclamation, Title)
+            cerrarExcel(MiAppExcel, MiLibro, MiHoja)
         End Try
     End Sub
     ''' <summary>
@@ -136,7 +140,7 @@ Partial Module Module1
             LetraInicial2 = 64
             t = "A"c
             f = 1
-            ' f is the header row: 1 with no titles, 2 with one title, 3 with both.
+            ' f is the header row: 1 with no titles, 2 with only the first title, 4 when the second title is given.
             If Not titulo1 = "" Then
                 .Range("A1:L1").Merge()
                 .Range("A1:L1").Value = titulo1
@@ -150,7 +154,7 @@ Partial Module Module1
                 .Range("A3:L2").Value = titulo2
                 .Range("A3:L2").Font.Bold = True
                 .Range("A3:L2").Font.Size = 12
-                f = f + 1
+                f = 4
             End If
             'Recorremos todas las filas, y para cada fila todas las columnas
             'y vamos escribiendo.
@@ -176,9 +180,9 @@ Partial Module Module1
 
                     If (dc.ValueType Is GetType(Decimal) OrElse dc.ValueType Is GetType(Double)) Then
                         With o.EntireColumn
-                            ' Built from the current culture's separators; with "," and "." it
-                            ' becomes "#,0.00", so 1234.5 shows as 1,234.50.
-                            .NumberFormat = "#" & millares & "0" & decimales & "00"
+                            ' Invariant format codes; Excel shows them with its own separators,
+                            ' so 1234.5 shows as 1,234.50 with "," and ".".
+                            .NumberFormat = "#,0.00"
                         End With
                     End If
                 End If
@@ -224,7 +228,7 @@ Partial Module Module1
             Next
 
             ' lngRow is now one past the last data row. With both titles and 3 rows, the header is
-            ' row 3, data rows 4 to 6 and lngRow 7, hence the "- 1" below.
+            ' row 4, data rows 5 to 7 and lngRow 8, hence the "- 1" below.
             lngColumn = lngRow
             letras = ""
             ' This loop uses the current letters before advancing. So LetraInicial2 starts at 65
@@ -303,7 +307,7 @@ Partial Module Module1
                 .Range("A3:L2").Value = titulo2
                 .Range("A3:L2").Font.Bold = True
                 .Range("A3:L2").Font.Size = 12
-                f = f + 1
+                f = 4
             End If
 
             ' Every column is exported here, since a DataColumn has no visibility flag to filter
@@ -326,7 +330,7 @@ Partial Module Module1
 
                 If (dc.DataType Is GetType(Decimal) OrElse dc.DataType Is GetType(Double)) Then
                     With o.EntireColumn
-                        .NumberFormat = "#" & millares & "0" & decimales & "00"
+                        .NumberFormat = "#,0.00"
                     End With
                 End If
             Next
