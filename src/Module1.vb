@@ -29,9 +29,11 @@
         btn.Text = mensaje
         btn.Visible = True
         btn.Show()
+        btn.Refresh()
         While inicio <= limite
-            inicio = inicio.AddSeconds(1)
+            Application.DoEvents()
             System.Threading.Thread.Sleep(500)
+            inicio = DateTime.Now
         End While
         btn.Visible = False
         Return True
@@ -52,7 +54,8 @@
         portmail = mINI.IniGet(file, "Aut_smtp", "mail_prt", "")
         sslmail = mINI.IniGet(file, "Aut_smtp", "mail_ssl", "")
         corenvmail = mINI.IniGet(file, "Aut_smtp", "mail_env", "")
-        debug = mINI.IniGet(file, "Comportamiento", "DbgApp", "")
+        Dim dbgTexto As String = mINI.IniGet(file, "Comportamiento", "DbgApp", "")
+        debug = (dbgTexto <> "") AndAlso CBool(dbgTexto)
 
         Try
             modoDeteccionAsistencia = Convert.ToInt32(mINI.IniGet(file, "Comportamiento", "ModoDeteccion", ""))
@@ -489,6 +492,7 @@
                 If dt2.Columns(indxcampos(j)).DataType = GetType(String) Then where = where & dt2.Columns(indxcampos(j)).ColumnName & " = '" & dt2.Rows(fila)(dt2.Columns(indxcampos(j)).ColumnName).ToString.Replace("'", "''") & "'"
                 If dt2.Columns(indxcampos(j)).DataType = GetType(Integer) Then where = where & dt2.Columns(indxcampos(j)).ColumnName & " = '" & dt2.Rows(fila)(dt2.Columns(indxcampos(j)).ColumnName).ToString & "'"
                 If dt2.Columns(indxcampos(j)).DataType = GetType(DateTime) Then where = where & dt2.Columns(indxcampos(j)).ColumnName & " = '" & dt2.Rows(fila)(dt2.Columns(indxcampos(j)).ColumnName).ToString & "'"
+                If dt2.Columns(indxcampos(j)).DataType IsNot GetType(String) AndAlso dt2.Columns(indxcampos(j)).DataType IsNot GetType(Integer) AndAlso dt2.Columns(indxcampos(j)).DataType IsNot GetType(DateTime) Then where = where & dt2.Columns(indxcampos(j)).ColumnName & " = '" & Convert.ToString(dt2.Rows(fila)(dt2.Columns(indxcampos(j)).ColumnName), System.Globalization.CultureInfo.InvariantCulture).Replace("'", "''") & "'"
 
                 If j < indxcampos.Length - 1 Then where = where & " AND "
             Next
