@@ -171,9 +171,9 @@ Partial Public Class RTEvents
                     fecha2 = IIf(datrarg.Rows(0)("fcese").ToString = "", Date.Today, datrarg.Rows(0)("fcese"))
 
                     ' One AFP detail per calendar year, e.g. finicio 15/03/2020 and fcese
-                    ' 31/12/2021 insert 2020 and 2021. If fcese is earlier than finicio, nothing
-                    ' is inserted.
-                    Do Until fecha1 > fecha2
+                    ' 31/12/2021 insert 2020 and 2021. If fcese is in an earlier year than
+                    ' finicio, nothing is inserted.
+                    Do Until fecha1.Year > fecha2.Year
                         'AREGAR LAS AFP DETALLE 
                         'val1 = year
                         'val3 = isotp
