@@ -66,7 +66,7 @@ Partial Public Class RTEvents
                     If Convert.ToString(DataGridView1.Rows(i).Cells("Nombre").Value) <> "" Then
                         nombtrabajador = Convert.ToString(DataGridView1.Rows(i).Cells("Nombre").Value)
                     End If
-                    If Convert.ToString(DataGridView1.Rows(i).Cells("Contraseña").Value) <> "" Then
+                    If DataGridView1.Columns.Contains("Contraseña") AndAlso Convert.ToString(DataGridView1.Rows(i).Cells("Contraseña").Value) <> "" Then
                         contraseñatrab = Convert.ToString(DataGridView1.Rows(i).Cells("Contraseña").Value)
                     End If
 
@@ -274,10 +274,10 @@ Partial Public Class RTEvents
                     If allgrid Then
                         ' The Integer index is stored as text in the String column, e.g. 3 becomes
                         ' "3".
-                        dt.Rows.Add(dr.Cells("Id Trabajador").Value.ToString, nombres, indhuella, huella2, dr.Cells("Contraseña").Value.ToString, "Si")
+                        dt.Rows.Add(dr.Cells("Id Trabajador").Value.ToString, nombres, indhuella, huella2, If(DataGridView1.Columns.Contains("Contraseña"), dr.Cells("Contraseña").Value.ToString, ""), "Si")
                     Else
                         If dr.Selected = True Then
-                            dt.Rows.Add(dr.Cells("Id Trabajador").Value.ToString, nombres, indhuella, huella2, dr.Cells("Contraseña").Value.ToString, "Si")
+                            dt.Rows.Add(dr.Cells("Id Trabajador").Value.ToString, nombres, indhuella, huella2, If(DataGridView1.Columns.Contains("Contraseña"), dr.Cells("Contraseña").Value.ToString, ""), "Si")
                         End If
                     End If
 
@@ -353,14 +353,22 @@ Partial Public Class RTEvents
             cboeps.DataSource = Nothing
             cboeps.Enabled = False
             txtaporteeps.Enabled = False
-            aportess = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.0804").Rows(0)("porcentaje").ToString
+            Dim dtpor As DataTable = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.0804")
+            aportess = ""
+            If dtpor.Rows.Count > 0 Then
+                aportess = dtpor.Rows(0)("porcentaje").ToString
+            End If
             txtaporteessalud.Text = aportess
             txtaporteeps.Text = "0"
         Else
             cboeps.Enabled = True
             txtaporteeps.Enabled = True
 
-            aportesssalud = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.00001").Rows(0)("porcentaje").ToString
+            Dim dtporsalud As DataTable = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.00001")
+            aportesssalud = ""
+            If dtporsalud.Rows.Count > 0 Then
+                aportesssalud = dtporsalud.Rows(0)("porcentaje").ToString
+            End If
             txtaporteessalud.Text = aportesssalud
         End If
     End Sub
