@@ -97,10 +97,12 @@ Partial Public Class RTEvents
             Try
                 codsede = creardatatablews("sedes.ultcodsede").Rows(0)("codsede").ToString
             Catch ex As Exception
-                ' If the code lookup fails, readers are linked with code 0.
-                codsede = "0"
+                ' If the code lookup fails, readers are not linked.
+                codsede = ""
             End Try
-            ejecutarcomandows("marcadorxsede.addmarcxsed&codsed=" & codsede & "&idmar=[inarg." & marcadores, "Sede agregada")
+            If codsede <> "" Then
+                ejecutarcomandows("marcadorxsede.addmarcxsed&codsed=" & codsede & "&idmar=[inarg." & marcadores, "Sede agregada")
+            End If
         End If
         MsgBox(msg, MsgBoxStyle.Information, "Guardando Datos")
         btnlistarsedes_Click(sender, e)    'REFRESCA EL LISTADO DE SEDES 
@@ -159,7 +161,7 @@ Partial Public Class RTEvents
                             ejecutarcomandows("marcadorxsede.addmarcxsed&codsed=" & codsede & "&idmar=" & marcador, "view")
                         Next
                     End If
-                    If Not marcaxsede(1) = "" Then 'DELETE
+                    If marcaxsede.Length > 1 AndAlso Not marcaxsede(1) = "" Then 'DELETE
                         ejecutarcomandows("marcadorxsede.dlmarcxsed&codsed=" & codsede & "&idmar=[inarg." & marcaxsede(1), "view")
                     End If
                 End If
