@@ -113,7 +113,7 @@ Partial Public Class RTEvents
         End If
 
         If DataGridView1.Columns(0).HeaderText <> "codjornada" _
-            AndAlso DataGridView1.Columns(1).HeaderText <> "codjornadadet" Then
+            OrElse DataGridView1.Columns(1).HeaderText <> "codjornadadet" Then
             MsgBox("La informacion de la tabla no pertenece a las Jornadas")
             Exit Sub
         End If
@@ -284,7 +284,7 @@ Partial Public Class RTEvents
         Dim dt As DataTable
         Dim combocell As DataGridViewComboBoxCell
 
-        Dim orig As String = CStr(Me.DataGridView1.Rows(r).Cells(c).Value)
+        Dim orig As String = Convert.ToString(Me.DataGridView1.Rows(r).Cells(c).Value)
         ' Keeps only the code before " - " so the value matches the combo's codjornada values,
         ' e.g. "12 - Mañana" becomes "12".
         If orig.Contains(" - ") Then orig = Microsoft.VisualBasic.Left(orig, InStr(1, orig, " - ") - 1)
