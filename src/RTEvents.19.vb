@@ -10,7 +10,7 @@ Partial Public Class RTEvents
         ' no-privileges message.
         If nivel = "1" Or nivel = "2" Or nivel = "3" Then
             ' An empty first cell in the first row is taken to mean no schedule is loaded.
-            If DataGridView1.Rows(0).Cells(0).Value.ToString = "" Then
+            If DataGridView1.RowCount = 0 OrElse DataGridView1.Rows(0).Cells(0).Value Is Nothing OrElse DataGridView1.Rows(0).Cells(0).Value.ToString = "" Then
                 MsgBox("No hay ningun registro para actualizar", MsgBoxStyle.Exclamation, Title)
             Else
                 ' Index 0 is the combo's placeholder, not a month.
@@ -53,6 +53,7 @@ Partial Public Class RTEvents
                         tquery2 = ""
                         tquery = ""
                         Dim tquery3 As String = ""
+                        Dim mfallo As Boolean = False
                         ' Index 13 is the whole-year entry and index 0 is the placeholder rejected
                         ' above, so this branch only sees indexes 1 to 12.
                         If cbomeshorario.SelectedIndex <> 13 Then
@@ -70,7 +71,7 @@ Partial Public Class RTEvents
                             ' minus 2. val3 is built as dd/MM/yyyy with a literal slash.
                             For i = 0 To DataGridView1.RowCount - 1
                                 ' If anything in this row throws, the row's remaining days are
-                                ' abandoned with no message, and the loop moves to the next row.
+                                ' abandoned, the loop moves to the next row, and a warning is shown at the end.
                                 Try
                                     ' Only cells whose value is Nothing are skipped. Any other
                                     ' value, including an empty string, is sent as val1.
@@ -177,6 +178,7 @@ Partial Public Class RTEvents
                                         End If
                                     End If
                                 Catch ex As Exception
+                                    mfallo = True
                                 End Try
                             Next
                             ' Runs only in month mode, after all add calls, with the month as two
@@ -214,12 +216,17 @@ Partial Public Class RTEvents
                                         Next
                                     End If
                                 Catch ex As Exception
+                                    mfallo = True
                                 End Try
                             Next
 
                         End If
-                        ' This message appears even when rows were skipped by the catches above.
-                        MsgBox("Datos actualizados", MsgBoxStyle.Information, Title)
+                        ' A warning replaces this message when rows were skipped by the catches above.
+                        If mfallo Then
+                            MsgBox("No se pudieron guardar todos los registros", MsgBoxStyle.Exclamation, Title)
+                        Else
+                            MsgBox("Datos actualizados", MsgBoxStyle.Information, Title)
+                        End If
                         ' Re-runs the btnHorario handler with the same sender and arguments once
                         ' all calls have been made.
                         btnHorario_Click(sender, e)
