@@ -19,7 +19,7 @@ Partial Public Class RTEvents
             Return
         End If
         ' An empty key in the first row's column 0 means nothing is loaded, so no delete is sent.
-        If DataGridView1.Rows(0).Cells(0).Value.ToString = "" Then
+        If DataGridView1.RowCount = 0 OrElse DataGridView1.Rows(0).Cells(0).Value Is Nothing OrElse DataGridView1.Rows(0).Cells(0).Value.ToString = "" Then
             MsgBox("No hay ningun registro para actualizar", vbExclamation, Title)
             Return
         End If
@@ -64,6 +64,7 @@ Partial Public Class RTEvents
             Dim profile As String = ""
             Dim periodo As String = ""
             Dim anio As String = ""
+            Dim huboerror As Boolean = False
             ' Every index other than 13 reaches this branch. Index 0 has already been rejected
             ' above, so only months 1 to 12 get here.
             If cbomeshorario.SelectedIndex <> 13 Then
@@ -81,7 +82,7 @@ Partial Public Class RTEvents
                 ' "05/03/2024".
                 For l = 0 To DataGridView1.RowCount - 1
                     ' An exception in a row stops the rest of that row's days and moves on to the
-                    ' next row. No error is shown, and the final message still says the data was
+                    ' next row. The final message then reports that not all the data was
                     ' saved.
                     Try
                         ' Day columns start at column 3, so day d is read from Cells(d + 2): day 1
@@ -188,6 +189,7 @@ Partial Public Class RTEvents
                             End If
                         End If
                     Catch ex As Exception
+                        huboerror = True
                     End Try
                 Next
                 ' The month is passed as two digits, for example "03", along with the year text.
@@ -220,11 +222,16 @@ Partial Public Class RTEvents
                             Next
                         End If
                     Catch ex As Exception
+                        huboerror = True
                     End Try
                 Next
             End If
-            ' This message appears even when rows were skipped by the caught exceptions.
-            MsgBox("Datos actualizados", vbInformation, Title)
+            ' When rows were skipped by the caught exceptions, a warning is shown instead.
+            If huboerror Then
+                MsgBox("No se pudieron guardar todos los registros", vbExclamation, Title)
+            Else
+                MsgBox("Datos actualizados", vbInformation, Title)
+            End If
             ' The schedule is reloaded through the schedule button's handler, so the grid shows
             ' what was saved.
             btnHorario_Click(sender, e)
