@@ -177,13 +177,14 @@ Partial Public Class RTEvents
                 MsgBox("se ha detectado" + validardes + " en la columna Descripcion, por favor revisar")
                 Exit Sub
             End If
-            ' Either branch ends in dd/MM/yyyy, the same text form used when adding and when
+            ' A valid date ends in dd/MM/yyyy, the same text form used when adding and when
             ' checking for repeats.
             If IsDate(DataGridView1.CurrentRow.Cells("Fecha").Value) Then
                 Dim dt As Date = Convert.ToDateTime(DataGridView1.CurrentRow.Cells("Fecha").Value)
                 tf = dt.ToString("dd/MM/yyyy")
             Else
-                tf = Convert.ToDateTime(DataGridView1.CurrentRow.Cells("Fecha").Value).ToString("dd/MM/yyyy")
+                MsgBox("Ingrese una fecha valida", MsgBoxStyle.Exclamation, Title)
+                Exit Sub
             End If
             ' When the description or the hidden idferiado is empty, no update is sent and no
             ' message is shown.
