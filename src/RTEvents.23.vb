@@ -23,12 +23,13 @@ Partial Public Class RTEvents
         chkhornoc.Visible = False
         cboplanttilla.Visible = False
         chkdesctard.Visible = False
+        DateTimePicker1.Enabled = True
         Select Case cbotipreporte.SelectedIndex
             Case 0 'RESUMEN DE  ASISTENCIA
                 btnGuardarAsist.Visible = True
             Case 1 'REPORTE ASISTENCIA GENERAL
-                ' DateTimePicker1 is enabled again only by Case Else. After this case it stays
-                ' disabled for indexes 0, 2, 3, 4 and 5.
+                ' DateTimePicker1 is enabled again for every other report type by the reset
+                ' above the Select.
                 DateTimePicker1.Enabled = False
             Case 2 'REPORTE ASISTENCIA DETALLADO
             Case 3 'REPORTE DE FALTAS
