@@ -40,7 +40,7 @@ Partial Public Class RTEvents
 
         Dim ab As String
 
-        sql2 = "asist.sincrocomp1&indx=1&codmachine=1&col1=[partfech.MM&val1=" + mes + "&col2=[partfech.YYYY&val2=" + anio + "&indx=1"
+        sql2 = "asist.sincrocomp1&indx=1&codmachine=[subcod.1&col1=[partfech.MM&val1=" + mes + "&col2=[partfech.YYYY&val2=" + anio + "&indx=1"
         condeshora = "asist.sincro1&indx=1&codmachine=[subcod.1&col1=[partfech.MM&val1=" + mes + "&col2=[partfech.YYYY&val2=" + anio + "&indx=1"
 
         ' Column positions handed to compararParaDB for the comparison; the second pass resets the
