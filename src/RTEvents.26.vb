@@ -95,7 +95,7 @@ Partial Public Class RTEvents
             ' Only rows marked INSERT are sent to the web database; punches with any other verdict
             ' are left as they are, so this never updates or deletes anything there.
             If result.Rows(pos)("observacion") = "INSERT" Then
-                ejecutarcomandows("asistencia.addasist&val1=" & dttemp.Rows(pos)("codmachine").ToString & "&val2=" & dttemp.Rows(pos)("enrollnumber").ToString & "&val3=" & dttemp.Rows(pos)("nombre").ToString & "&val4=" & fecha, "view")
+                ejecutarcomandows("asistencia.addasist&val1=" & dttemp.Rows(pos)("codmachine").ToString & "&val2=" & dttemp.Rows(pos)("enrollnumber").ToString & "&val3=" & Uri.EscapeDataString(dttemp.Rows(pos)("nombre").ToString) & "&val4=" & fecha, "view")
             End If
         Next
         Call MsgBox("Finalizo el proceso de sincronizacion con la base de datos", MsgBoxStyle.Information, Title)
