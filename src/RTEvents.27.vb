@@ -38,7 +38,7 @@ Partial Public Class RTEvents
         dtnot.Columns.Add("nombre", GetType(String))
         dtnot.Columns.Add("fecha", GetType(String))
 
-        If Not dtmarcador.Columns.Contains("idmarcador") And Not dtmarcador.Columns.Contains("nombre") And Not dtmarcador.Columns.Contains("ip") And Not dtmarcador.Columns.Contains("puerto") And Not dtmarcador.Columns.Contains("tipo") Then
+        If Not dtmarcador.Columns.Contains("idmarcador") Or Not dtmarcador.Columns.Contains("nombre") Or Not dtmarcador.Columns.Contains("ip") Or Not dtmarcador.Columns.Contains("puerto") Or Not dtmarcador.Columns.Contains("tipo") Then
             MsgBox("tabla de marcadores incorrectar la operacion no puede contunuar", MsgBoxStyle.Critical, "Cargando Registros")
             Return dtnot
         End If
@@ -182,6 +182,8 @@ Partial Public Class RTEvents
                     Else
                         escribirlog(My.Application.Info.DirectoryPath + "\log\efnlog", "No data FROM terminal returns!")
                     End If
+
+                    discon_lector(dtmarcador.Rows(r).Item("tipo"))
 
                 End If
 
@@ -406,13 +408,17 @@ Partial Public Class RTEvents
         Dim result As Short = 0
         Dim rng As String = ""
         Dim h1, h2 As DateTime
+        Dim tipoabierto As Object = Nothing
 
         For r As Integer = 0 To dtmarcador.Rows.Count - 1
 
+            If tipoabierto IsNot Nothing Then discon_lector(tipoabierto)
+            tipoabierto = Nothing
 
             If Not con_lector(dtmarcador.Rows(r).Item("ip"), dtmarcador.Rows(r).Item("puerto"), dtmarcador.Rows(r).Item("tipo")) Then
                 Continue For
             Else
+                tipoabierto = dtmarcador.Rows(r).Item("tipo")
 
 
                 ' Rows go into slots 1 to 49, and slot 50 is written after the loop. So an empty
@@ -485,6 +491,7 @@ Partial Public Class RTEvents
         ' This runs once, after all terminals, on whatever connection lstaxCZKEM1(0) holds then.
         ' It sets slot 50 to 00:00 to 23:59 in all seven blocks.
         lstaxCZKEM1(0).SetTZInfo(iMachineNumber, 50, "00002359000023590000235900002359000023590000235900002359")
+        If tipoabierto IsNot Nothing Then discon_lector(tipoabierto)
 
         ' The result is 1 on every path, so failures show only in the log.
         Return 1
