@@ -37,6 +37,7 @@ Partial Public Class RTEvents
                         End If
                     Else
 
+                        idx = -1
                         dr = dthorario.Select("h1 ='" & dttxh.Rows(i).Item("h1") & "' AND h2='" & dttxh.Rows(i).Item("h2") & "'")
 
                         If dr.Length > 0 Then
@@ -62,6 +63,7 @@ Partial Public Class RTEvents
                     End If
 
                 Next
+                discon_lector(dtmarcador.Rows(k).Item("tipo"))
             End If
         Next
         ' Returns 1 whenever dthorario has rows, even if no clock connected or some users failed.
@@ -91,8 +93,8 @@ Partial Public Class RTEvents
             ' the month. f2 ends the first span on that day and f1a starts the second span on the
             ' day after. Example: a value of 20 in month 3 gives f1 = 1st, f2 = 20th, f1a = 21st
             ' and f2a = 31st.
-            f.f2 = Convert.ToDateTime(idempresaini.ToString("00") & "/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & (numanio1.Value).ToString("0000")).ToString("dd/MM/yyyy")
-            f.f1a = Convert.ToDateTime((idempresaini + 1).ToString("00") & "/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & (numanio1.Value).ToString("0000")).ToString("dd/MM/yyyy")
+            f.f2 = Convert.ToDateTime("01/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & (numanio1.Value).ToString("0000")).AddDays(idempresaini - 1).ToString("dd/MM/yyyy")
+            f.f1a = Convert.ToDateTime("01/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & (numanio1.Value).ToString("0000")).AddDays(idempresaini).ToString("dd/MM/yyyy")
             f.f2a = Convert.ToDateTime("01/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & (numanio1.Value).ToString("0000")).AddMonths(1).AddDays(-1).ToString("dd/MM/yyyy")
 
             f.lblnombre.Text = DataGridView1.CurrentRow.Cells("Nombre").Value.ToString
@@ -112,8 +114,8 @@ Partial Public Class RTEvents
             f1.f1 = CDate("01/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & (numanio1.Value).ToString("0000"))
             ' Same month spans as the payroll branch above; only the column and the simulation
             ' called differ.
-            f1.f2 = Convert.ToDateTime(idempresaini.ToString("00") & "/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & (numanio1.Value).ToString("0000")).ToString("dd/MM/yyyy")
-            f1.f1a = Convert.ToDateTime((idempresaini + 1).ToString("00") & "/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & (numanio1.Value).ToString("0000")).ToString("dd/MM/yyyy")
+            f1.f2 = Convert.ToDateTime("01/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & (numanio1.Value).ToString("0000")).AddDays(idempresaini - 1).ToString("dd/MM/yyyy")
+            f1.f1a = Convert.ToDateTime("01/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & (numanio1.Value).ToString("0000")).AddDays(idempresaini).ToString("dd/MM/yyyy")
             f1.f2a = Convert.ToDateTime("01/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & (numanio1.Value).ToString("0000")).AddMonths(1).AddDays(-1).ToString("dd/MM/yyyy")
 
             f1.lblnombre.Text = DataGridView1.CurrentRow.Cells("Nombre").Value.ToString
