@@ -114,6 +114,7 @@ Partial Public Class RTEvents
 
                     System.Diagnostics.Process.Start(rutalogo)
                 Catch ex As Exception
+                    MsgBox("Error: " & ex.Message, MsgBoxStyle.Exclamation, Title)
                 End Try
             End If
         End If
@@ -168,6 +169,7 @@ Partial Public Class RTEvents
 
                         System.Diagnostics.Process.Start(rutaimg)
                     Catch ex As Exception
+                        MsgBox("Error: " & ex.Message, MsgBoxStyle.Exclamation, Title)
                     End Try
                 End If
             End If
@@ -344,7 +346,7 @@ Partial Public Class RTEvents
         ' Navigation keys are skipped, so browsing the list with arrows does not re-filter it and
         ' reset the text.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Down Or e.KeyCode = Keys.Up Or _
-           e.KeyCode = Keys.Shift Or e.KeyCode = Keys.Home Or e.KeyCode = Keys.End Then
+           e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Home Or e.KeyCode = Keys.End Then
             ' Do nothing for these keys.
             Exit Sub
         End If
@@ -479,6 +481,7 @@ Partial Public Class RTEvents
 
             Catch ex As Exception
                 MsgBox("Error: " & ex.Message, MsgBoxStyle.Exclamation, "error")
+                lstaxCZKEM1(0).EnableDevice(iMachineNumber, True)
                 lstaxCZKEM1(0).Disconnect()
                 bIsConnected = False
 
@@ -500,7 +503,7 @@ Partial Public Class RTEvents
     End Sub
 
     Private Sub btnfirma_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnfirma.Click
-        OpenFileDialog1.Filter = "user(*.jpg)|*.png"
+        OpenFileDialog1.Filter = "user(*.jpg)|*.jpg"
         OpenFileDialog1.FileName = "firma.jpg"
 
         If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -510,7 +513,11 @@ Partial Public Class RTEvents
         ' A cancelled dialog keeps the earlier rutafirma, so the previous signature is loaded
         ' again.
         If rutafirma <> "" Then
-            btnfirma.BackgroundImage = System.Drawing.Image.FromFile(rutafirma)
+            Dim anterior As System.Drawing.Image = btnfirma.BackgroundImage
+            Using img As System.Drawing.Image = System.Drawing.Image.FromFile(rutafirma)
+                btnfirma.BackgroundImage = New System.Drawing.Bitmap(img)
+            End Using
+            If anterior IsNot Nothing Then anterior.Dispose()
             btnfirma.Text = ""
         End If
     End Sub
