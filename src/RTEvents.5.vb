@@ -55,7 +55,7 @@ Partial Public Class RTEvents
                     If dte2.Rows.Count > 0 Then
                         ' The hours text is converted to Integer, so fractional hours are rounded
                         ' before multiplying.
-                        Dim contadorvalor1 As Integer = dte2.Rows(0)("horas").ToString
+                        Dim contadorvalor1 As Integer = If(dte2.Rows(0)("horas").ToString = "", "0", dte2.Rows(0)("horas").ToString)
                         ' The amount is hours × rate × 1.25. For example, 4 hours at 10.00 gives
                         ' 50.00.
                         Dim total As Double = Math.Round(contadorvalor1 * precio * 1.25, 2)
@@ -125,7 +125,7 @@ Partial Public Class RTEvents
         ' The dates are built as dd/MM/yyyy and parsed with the current culture, so the culture
         ' must read the day first.
         Dim fecha2 As String = Convert.ToDateTime(dia.ToString("00") & "/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & numanio1.Value.ToString("0000")).ToString("dd/MM/yyyy")
-        Dim fecha1a As String = Convert.ToDateTime((dia + 1).ToString("00") & "/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & numanio1.Value.ToString("0000")).ToString("dd/MM/yyyy")
+        Dim fecha1a As String = Convert.ToDateTime(fecha2).AddDays(1).ToString("dd/MM/yyyy")
         Dim fecha2a2 As Date = Convert.ToDateTime(("01/" + (cbomes1.SelectedIndex + 1).ToString("00") & "/" & numanio1.Value.ToString("0000"))).AddMonths(1)
         Dim fecha2a As String = fecha2a2.AddDays(-1).ToString("dd/MM/yyyy")
 
@@ -400,6 +400,7 @@ Partial Public Class RTEvents
         Dim preview As New preview
         Call preview.descuentos()
         preview.ShowDialog()
+        preview.Dispose()
     End Sub
 
 End Class
