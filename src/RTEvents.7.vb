@@ -118,7 +118,7 @@ Inherits System.Windows.Forms.Form
         If Convert.ToString(DataGridView1.CurrentRow.Cells("codregistro").Value) = "" Then
             ' If this lookup returns any row for the worker on that date, the schedule marks a
             ' rest day and the insert is refused.
-            If creardatatablews("jornadaxusuario.lstju" + "&val1=[codjornada." + "0" + "&val2=[fecha." + CStr(dia) + "&val3=[jxucodusu." + (DataGridView1.CurrentRow.Cells("Id Trabajador").Value.ToString)).Rows.Count > 0 Then
+            If creardatatablews("jornadaxusuario.lstju" + "&val1=[codjornada." + "0" + "&val2=[fecha." + dia.ToString("dd/MM/yyyy") + "&val3=[jxucodusu." + (DataGridView1.CurrentRow.Cells("Id Trabajador").Value.ToString)).Rows.Count > 0 Then
                 MsgBox("No se puede agregar registro de asistencia cuando el horario indica descanso", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Title)
                 Exit Sub
             End If
