@@ -8,7 +8,7 @@ Partial Public Class RTEvents
         If e.KeyCode = Keys.Enter Or _
             e.KeyCode = Keys.Down Or _
             e.KeyCode = Keys.Up Or _
-            e.KeyCode = Keys.Shift Or _
+            e.KeyCode = Keys.ShiftKey Or _
             e.KeyCode = Keys.Home Or _
             e.KeyCode = Keys.End Or _
             e.KeyCode = Keys.Delete Then Exit Sub
@@ -103,6 +103,11 @@ Partial Public Class RTEvents
             MsgBox("se ha detectado" & msg & " en el Nombre de usuario, por favor revisar", MsgBoxStyle.Exclamation, Title)
             Exit Sub
         End If
+        msg = limitartextogridview("[0-9a-zA-ZñÑáéíóúÁÉÍÓÚ*_ ]", txtpass.Text, 3, 14, 0)
+        If msg <> "" Then
+            MsgBox("se ha detectado" & msg & " en la Contraseña, por favor revisar", MsgBoxStyle.Exclamation, Title)
+            Exit Sub
+        End If
 
         If cbotipusuario.Text = "" Then
             MsgBox("No ha seleccionado el privilegio de usuario")
@@ -113,7 +118,7 @@ Partial Public Class RTEvents
             MsgBox("Nombre de Usuario repetido", MsgBoxStyle.Information, "Agregando Usuarios")
             Exit Sub
         End If
-        ejecutarcomandows("login.addlogin&usu=" & txtusu.Text & "&ps=" & txtpass.Text & "&niv=" & cbotipusuario.SelectedIndex + 1 & "", "Usuario agregado")
+        ejecutarcomandows("login.addlogin&usu=" & txtusu.Text & "&ps=" & txtpass.Text & "&niv=" & cbotipusuario.SelectedIndex + Convert.ToInt16(nivel) & "", "Usuario agregado")
         MsgBox(Module1.msg, MsgBoxStyle.Information, "Guardando Datos")
         txtusu.Text = ""
         txtpass.Text = ""
