@@ -20,6 +20,10 @@ Partial Public Class RTEvents
             MsgBox("El formato no contiene la columna Trabajador", MsgBoxStyle.Exclamation, Title)
             Exit Sub
         End If
+        If Not DataGridView1.Columns.Contains("Id Trabajador") Then
+            MsgBox("El formato no contiene la columna Id Trabajador", MsgBoxStyle.Exclamation, Title)
+            Exit Sub
+        End If
         If Not DataGridView1.Columns.Contains("Fecha") Then
             MsgBox("El formato no contiene la columna Fecha", MsgBoxStyle.Exclamation, Title)
             Exit Sub
@@ -202,7 +206,7 @@ Partial Public Class RTEvents
         For column As Integer = 1 To DataGridView1.Columns.Count - 1
             Dim diaQ As DateTime
             q3 = DataGridView1.Rows(0).Cells(column).Value.ToString
-            q3 = q3.Replace(vbCrLf, "").Replace(vbCr, "").Replace(vbLf, "").Trim.ToUpper
+            q3 = q3.Replace(vbCrLf, "").Replace(vbCr, "").Replace(vbLf, "").Trim.ToUpper.Replace("'", "''")
             q2 = ""
             ' Every space-separated word must appear in nombre. "A B" gives "nombre like '%A%' AND
             ' nombre like '%B%'". A header with no space leaves the filter empty, and Select("")
@@ -294,7 +298,7 @@ Partial Public Class RTEvents
     End Sub
     Private Sub cbonomjornadadet_SelectedValueChanged(sender As System.Object, e As System.EventArgs) Handles cbonomjornadadet.SelectedValueChanged
         Dim borrador As String = ""
-        cbonomjornadadet.Text = borrador
+        borrador = cbonomjornadadet.Text
         'cambiar la tolerancia
         If cbonomjornadadet.Text.ToUpper.Contains("INGRESO") Or cbonomjornadadet.Text.ToUpper.Contains("FIN") Then
             ' Value is set to 0 first because 0 lies in both ranges (0..50 and -50..0), so the
@@ -457,7 +461,11 @@ Public Class CalendarCell
             ' The editor gets only the date part of the cell value. Any failure here is swallowed,
             ' such as a value CDate cannot convert, and the control keeps its previous value.
             Dim ctl As CalendarEditingControl = CType(DataGridView.EditingControl, CalendarEditingControl)
-            ctl.Value = CDate(Me.Value).Date
+            If Convert.ToString(Me.Value).Trim = "" Then
+                ctl.Value = DateTime.Now.Date
+            Else
+                ctl.Value = CDate(Me.Value).Date
+            End If
 
         Catch ex As Exception
 
