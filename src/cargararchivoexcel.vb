@@ -4,11 +4,12 @@ Public Class cargararchivoexcel
 
     Private Sub btnselfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnselfile.Click
         Me.OpenFileDialog1.Filter = "user(*.xls)|*.xls"
+        Dim prevfile As String = OpenFileDialog1.FileName
         OpenFileDialog1.FileName = "1_StandardReport.xls"
-        ' Cleared before the combo is refilled, so SelectedIndexChanged raised while rebinding
-        ' does not reload the grid; the grid is loaded once below.
-        loadfile = False
         If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
+            ' Cleared before the combo is refilled, so SelectedIndexChanged raised while rebinding
+            ' does not reload the grid; the grid is loaded once below.
+            loadfile = False
             Me.txtrutafile.Text = OpenFileDialog1.FileName
 
             cbohojaxls.DataSource = Nothing
@@ -18,6 +19,8 @@ Public Class cargararchivoexcel
 
             llenardatagrid2(RTEvents.DataGridView1, excel_datatable2(OpenFileDialog1.FileName, tablexlsx))
             loadfile = True
+        Else
+            OpenFileDialog1.FileName = prevfile
         End If
     End Sub
 
