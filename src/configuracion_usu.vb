@@ -15,7 +15,8 @@ Public Class configuracion_usu
         End If
     End Sub
     Private Sub cbotipconfig_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbotipconfig.DropDown
-        ' Unbinding first lets the list reload from the service on every drop-down.
+        ' The list bound at Load is kept, so opening it keeps the chosen type and its grid.
+        If cbotipconfig.DataSource IsNot Nothing Then Exit Sub
         cbotipconfig.DataSource = Nothing
         llenarcbo_id(cbotipconfig, creardatatablews("tipconfig.lsttipconf"), "descripcion", "codtipconfig", True, "1", "Seleccione")
     End Sub
@@ -57,6 +58,7 @@ Public Class configuracion_usu
         End If
         If DataGridView1.ColumnCount > 0 Then
             For i As Int16 = 0 To DataGridView1.RowCount - 1
+                If DataGridView1.Rows(i).IsNewRow Then Continue For
                 ' One service call per row: val1 is the chosen clock, val2 the row's
                 ' codmarcadorxjornada.
                 ejecutarcomandows("marcadorxjornada.updmarcxjor&val1=" & DataGridView1.Rows(i).Cells("Marcador").Value & "&val2=" & DataGridView1.Rows(i).Cells("codmarcadorxjornada").Value, "view")
