@@ -53,7 +53,7 @@ Public Class frmeditcontrato
 
     Private Sub cboregsalud_DropDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboregsalud.DropDown
 
-        llenarcbo_id(cboregsalud, creardatatablews("regimensegsalud.lstregsalud&val=1"), "descripcion", "codregimensegsalud", False, "1", "Seleccione")
+        llenarcbo_id(cboregsalud, creardatatablews("regimensegsalud.lstregsalud&val1=1"), "descripcion", "codregimensegsalud", False, "1", "Seleccione")
 
     End Sub
 
@@ -64,7 +64,8 @@ Public Class frmeditcontrato
             cboeps.DataSource = Nothing
             cboeps.Enabled = False
             txtaporteeps.Enabled = False
-            Dim porcentaje As String = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.0804").Rows(0)("porcentaje").ToString
+            Dim dtpor As DataTable = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.0804")
+            Dim porcentaje As String = If(dtpor.Rows.Count > 0, dtpor.Rows(0)("porcentaje").ToString, "")
 
             txtaporteessalud.Text = porcentaje
             txtaporteeps.Text = "0"
@@ -72,7 +73,8 @@ Public Class frmeditcontrato
 
             cboeps.Enabled = True
             txtaporteeps.Enabled = True
-            Dim porcentaje As String = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.00001").Rows(0)("porcentaje").ToString
+            Dim dtpor As DataTable = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.00001")
+            Dim porcentaje As String = If(dtpor.Rows.Count > 0, dtpor.Rows(0)("porcentaje").ToString, "")
 
             txtaporteessalud.Text = porcentaje
 
