@@ -159,8 +159,8 @@ Partial Public Class opcionesusu
         Try
             If lblruta.Text <> "" AndAlso File.Exists(lblruta.Text) Then
                 Dim extensionfile As String
-                ' The last four characters are kept, so "a.pdf" gives ".pdf".
-                extensionfile = Strings.Right(lblruta.Text, 4)
+                ' The extension is kept with its dot, so "a.pdf" gives ".pdf".
+                extensionfile = Path.GetExtension(lblruta.Text)
                 ' The remote name puts the day before the month. For example, 3 March 2024
                 ' 14:30:00 for user 17 with ".pdf" gives "2024-03-03-143000-17.pdf". The same name
                 ' is rebuilt in val6 below and must match exactly, or the record will point at a
@@ -168,12 +168,12 @@ Partial Public Class opcionesusu
                 escribirfilews(Format(dtpfjustif.Value, "yyyy-dd-MM-HHmmss") & "-" & codusuario & extensionfile, UrlSafeBase64Encode(ConvertFileToBase64(lblruta.Text)))
                 ' The upload above runs before the record is added. Start and end are sent on the
                 ' fixed date 01/01/1900 because only their time matters.
-                ejecutarcomandows("justificaciones.addjust&val1=" & codusuario & "&val2=" & Format(dtpfjustif.Value, "dd/MM/yyyy") & "&val3=01/01/1900 " & Format(dtpingjustif.Value, "HH:mm:ss") & "&val4=01/01/1900 " & Format(dtpsaljustif.Value, "HH:mm:ss") & "&val5=" & txtdescjustif.Text & "&val6=" & Format(dtpfjustif.Value, "yyyy-dd-MM-HHmmss") & "-" & codusuario & extensionfile, "Justificacion agregado")
+                ejecutarcomandows("justificaciones.addjust&val1=" & codusuario & "&val2=" & Format(dtpfjustif.Value, "dd/MM/yyyy") & "&val3=01/01/1900 " & Format(dtpingjustif.Value, "HH:mm:ss") & "&val4=01/01/1900 " & Format(dtpsaljustif.Value, "HH:mm:ss") & "&val5=" & Uri.EscapeDataString(txtdescjustif.Text) & "&val6=" & Format(dtpfjustif.Value, "yyyy-dd-MM-HHmmss") & "-" & codusuario & extensionfile, "Justificacion agregado")
             Else
                 If MsgBox("No se ha seleccionado imagen desea continuar?", MsgBoxStyle.YesNo, "Guardando Datos") = vbNo Then
                     Exit Sub
                 End If
-                ejecutarcomandows("justificaciones.addjust&val1=" & codusuario & "&val2=" & Format(dtpfjustif.Value, "dd/MM/yyyy") & "&val3=01/01/1900 " & Format(dtpingjustif.Value, "HH:mm:ss") & "&val4=01/01/1900 " & Format(dtpsaljustif.Value, "HH:mm:ss") & "&val5=" & txtdescjustif.Text & "&val6=[nullarg.", "Justificacion agregado")
+                ejecutarcomandows("justificaciones.addjust&val1=" & codusuario & "&val2=" & Format(dtpfjustif.Value, "dd/MM/yyyy") & "&val3=01/01/1900 " & Format(dtpingjustif.Value, "HH:mm:ss") & "&val4=01/01/1900 " & Format(dtpsaljustif.Value, "HH:mm:ss") & "&val5=" & Uri.EscapeDataString(txtdescjustif.Text) & "&val6=[nullarg.", "Justificacion agregado")
             End If
             MsgBox(Msg, MsgBoxStyle.Information, "Guardando Datos")
         Catch ex As Exception
@@ -208,6 +208,7 @@ Partial Public Class opcionesusu
                     ConvertBase64toFile(UrlSafeBase64Decode(datos), rutalocal)
                     System.Diagnostics.Process.Start(rutalocal)
                 Catch ex As Exception
+                    MsgBox(" Error:" & ex.Message.ToString, MsgBoxStyle.Exclamation, Title)
                 End Try
             End If
         End If
