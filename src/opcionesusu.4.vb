@@ -56,6 +56,7 @@ Partial Public Class opcionesusu
                         Else
                             MsgBox("La fecha de permiso no tiene el formato de fecha", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, Title)
                             fecha = ""
+                            Exit Sub
                         End If
                         ' Times are sent as a date-time on a fixed day, so only the time part
                         ' carries meaning. The raw cell text is sent, not the checker's result.
