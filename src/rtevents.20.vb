@@ -9,6 +9,7 @@ Partial Public Class RTEvents
     ''' </summary>
     Private Sub btnHorario2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnHorario2.Click
         btnHorario2.Enabled = False
+        Try
 
         Dim varwhereglob As String = ""
 
@@ -75,7 +76,9 @@ Partial Public Class RTEvents
 
             Next
         Next
-        btnHorario2.Enabled = True
+        Finally
+            btnHorario2.Enabled = True
+        End Try
 
     End Sub
 
