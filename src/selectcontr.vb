@@ -22,9 +22,12 @@ Public Class selectcontr
             End If
             i += 1
         End While
+        If String.IsNullOrEmpty(descripcion) Then
+            Exit Sub
+        End If
         descripcion = descripcion.TrimEnd(",")
         ' Removes the trailing comma and the first character, so "'a','b'," becomes "a','b'". With
-        ' nothing checked the string is empty and Substring throws ArgumentOutOfRangeException.
+        ' nothing checked the handler has already returned above.
         descripcion = descripcion.Substring(1, descripcion.Length - 1)
         Call ejecutarcomandows("tipcontrato.deltipct&val1=" & descripcion, "view")
         MsgBox("Contrato eliminado exitosamente", MsgBoxStyle.OkOnly, "Eliminando")
