@@ -26,7 +26,7 @@ Partial Module Module1
 
         Dim dtHojas As New DataTable()
         If Not File.Exists(SLibro) Then
-            MsgBox("No se encontró el Libro: " + SLibro, CType(14, MsgBoxStyle), "Ruta inválida")
+            MsgBox("No se encontró el Libro: " + SLibro, MsgBoxStyle.Exclamation, "Ruta inválida")
             Return New DataTable()
         End If
         Try
@@ -53,7 +53,7 @@ Partial Module Module1
 
     Public Function excel_datatable(ByVal SLibro As String, sHoja As String) As DataTable
         If Not File.Exists(SLibro) Then
-            MsgBox("No se encontró el Libro: " + SLibro, CType(14, MsgBoxStyle), "Ruta inválida")
+            MsgBox("No se encontró el Libro: " + SLibro, MsgBoxStyle.Exclamation, "Ruta inválida")
             Return New DataTable()
         End If
         Dim dtFechaTxt As DataTable, dtFechaNum As DataTable, dtHoras As DataTable
@@ -94,7 +94,7 @@ Partial Module Module1
                 Next
             Next
         Catch ex As Exception
-            MsgBox(ex.Message, CType(14, MsgBoxStyle), Title)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, Title)
             Return New DataTable()
         End Try
         Return dtFechaNum 'devuelve un DataTable
@@ -103,7 +103,7 @@ Partial Module Module1
     Public Function excel_datatable2(ByVal SLibro As String, sHoja As String) As DataTable
         Dim SQL As String = "" ' sentencia
         If Not File.Exists(SLibro) Then
-            MsgBox("No se encontró el Libro: " + SLibro, CType(14, MsgBoxStyle), "Ruta inválida")
+            MsgBox("No se encontró el Libro: " + SLibro, MsgBoxStyle.Exclamation, "Ruta inválida")
             Return New DataTable()
         End If
         Dim dtFechaTxt As DataTable, dtFechaNum As DataTable, dtHoras As DataTable
@@ -146,7 +146,7 @@ Partial Module Module1
                 Next
             Next
         Catch ex As Exception
-            MsgBox(ex.Message, CType(14, MsgBoxStyle), Title)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, Title)
             Return New DataTable()
         End Try
         Return dtFechaNum 'devuelve un DataTable
@@ -155,7 +155,7 @@ Partial Module Module1
 
     Private Function insertarEnXls(ByVal SLibro As String, sHoja As String)
         If Not File.Exists(SLibro) Then
-            MsgBox("No se encontró el Libro: " + SLibro, CType(14, MsgBoxStyle), "Ruta inválida")
+            MsgBox("No se encontró el Libro: " + SLibro, MsgBoxStyle.Exclamation, "Ruta inválida")
             Return New DataTable()
         End If
         Dim connStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + SLibro + ";" + "Extended Properties='Excel 8.0;HDR=YES;IMEX=1';"
@@ -221,7 +221,7 @@ Partial Module Module1
     Public Function datatable_desde_excel(SLibro As String, Optional sHoja As String = "") As DataTable
         Dim cadena_conexion As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + SLibro + ";" + "Extended Properties=""Excel 8.0;HDR=YES;IMEX=1"""
         If Not File.Exists(SLibro) Then
-            MsgBox("No se encontró el Libro: " + SLibro, CType(14, MsgBoxStyle), "Ruta inválida")
+            MsgBox("No se encontró el Libro: " + SLibro, MsgBoxStyle.Exclamation, "Ruta inválida")
             Return New DataTable()
         End If
         Dim dt As New DataTable()
@@ -248,7 +248,7 @@ Partial Module Module1
                 da.Fill(dt)
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, CType(14, MsgBoxStyle), Nothing)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, Nothing)
         End Try
         Return dt
     End Function
@@ -439,7 +439,7 @@ Partial Module Module1
             End Using
         Catch WebException As WebException
             ' Grabar error en Log Interno
-            MsgBox("error:" + WebException.Message.ToString(), CType(14, MsgBoxStyle), Title)
+            MsgBox("error:" + WebException.Message.ToString(), MsgBoxStyle.Exclamation, Title)
             escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message.ToString())
 
         End Try

@@ -365,7 +365,7 @@ finlectura:
                 End If
             End While
         Catch ex As Exception
-            MsgBox(ex.Message, CType(14, MsgBoxStyle))
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         lstaxCZKEM1(0).EnableDevice(iMachineNumber, True)

@@ -323,11 +323,10 @@ Partial Public Class RTEvents
         Dim fec2 As String
         ' fec2 is the closing day in the chosen month, and fec20 is the day after it. For example,
         ' closing day 25 gives days 25 and 26. Convert.ToDateTime parses with the current culture,
-        ' so it must read day first. A closing day past the month's end, or equal to its last day
-        ' for fec20, fails to convert.
+        ' so it must read day first. A closing day past the month's end fails to convert.
         fec2 = (Convert.ToDateTime((diacierre.ToString("00") & "/" & (cbomes1.SelectedIndex + 1).ToString("00") & "/" & numanio1.Value.ToString("0000")))).ToString("dd/MM/yyyy")
         Dim fec20 As String
-        fec20 = (Convert.ToDateTime((diacierre + 1).ToString("00") & "/" & (cbomes1.SelectedIndex + 1).ToString(("00")) & "/" & numanio1.Value.ToString("0000"))).ToString("dd/MM/yyyy")
+        fec20 = Convert.ToDateTime(fec2).AddDays(1).ToString("dd/MM/yyyy")
         Dim fec30 As String
         ' First of the month plus one month minus one day gives the month's last day. For index 1
         ' that is the 28th or 29th.

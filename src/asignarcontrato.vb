@@ -212,14 +212,16 @@ Public Class asignarcontrato
             cboeps.DataSource = Nothing
             cboeps.Enabled = False
             txtaporteeps.Enabled = False
-            porcessalud = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.0804").Rows(0)("porcentaje").ToString
+            Dim dtpor As DataTable = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.0804")
+            porcessalud = If(dtpor.Rows.Count > 0, dtpor.Rows(0)("porcentaje").ToString, "")
             txtaporteessalud.Text = porcessalud
             txtaporteeps.Text = "0"
         Else
             cboeps.Enabled = True
             txtaporteeps.Enabled = True
 
-            porcsal = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.00001").Rows(0)("porcentaje").ToString
+            Dim dtpor As DataTable = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.00001")
+            porcsal = If(dtpor.Rows.Count > 0, dtpor.Rows(0)("porcentaje").ToString, "")
             txtaporteessalud.Text = porcsal
         End If
     End Sub

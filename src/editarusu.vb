@@ -123,7 +123,11 @@ Public Class editarusu
         End If
 
         If rutafirma <> "" Then
-            btnfirma.BackgroundImage = System.Drawing.Bitmap.FromFile(rutafirma)
+            Dim anterior As System.Drawing.Image = btnfirma.BackgroundImage
+            Using img As System.Drawing.Image = System.Drawing.Image.FromFile(rutafirma)
+                btnfirma.BackgroundImage = New System.Drawing.Bitmap(img)
+            End Using
+            If anterior IsNot Nothing Then anterior.Dispose()
             btnfirma.Text = ""
         End If
 
@@ -144,6 +148,7 @@ Public Class editarusu
                 Process.Start("Firma_" & enrollnumber & ".jpg")
 
             Catch ex As Exception
+                MsgBox("Error: " & ex.Message, MsgBoxStyle.Exclamation, Title)
 
             End Try
 
