@@ -243,6 +243,13 @@ Public Class AsistenciaTests
         Elegir(f, f.cboempresa, "cboempresa_DropDown", "Empresa", otra)
         Invocar(f, "cboempresa_DropDownClosed", f.cboempresa, EventArgs.Empty)
         Assert.Equal(12D, f.nmdiacierre.Value)
+        For Each tipo In {4, 5}
+            f.cbotipreporte.SelectedIndex = tipo
+            Elegir(f, f.cboempresa, "cboempresa_DropDown", "ID_Empresa", codemp)
+            f.cbomes1.SelectedIndex = 1
+            f.numanio1.Value = 2023
+            Clic(f, "btnbucar_Click")
+        Next
         Assert.Equal({"No ha establecido una fecha de cierre", "No ha establecido una fecha de cierre"}, Mensajes.ToArray())
     End Sub
 
@@ -291,6 +298,8 @@ Public Class AsistenciaTests
         Dim contenido = File.ReadAllText(Directory.GetFiles(ruta, "Rep_*").Single())
         Assert.Contains(nombre, contenido)
         Assert.Contains("08:20:00", contenido)
+        Principal().cbotipreporte.SelectedIndex = 2
+        Assert.True(Principal().DateTimePicker1.Enabled)
         Assert.Equal("7", creardatatablews("limitetardanza.lstlimite").Rows(0)("limite").ToString)
         Directory.Delete(ruta, True)
     End Sub

@@ -248,7 +248,14 @@ Public Class MaestrosTests
         Clic(f, "btnlstlogin_Click")
         Assert.Equal("2", Fila(g, "Usuario", otro).Cells("Nivel").Value)
         nivel = "2"
+        Dim tercero = Nuevo("Usuario")
+        f.txtusu.Text = tercero
+        f.txtpass.Text = "clave3"
+        Invocar(f, "cbotipusuario_DropDown", f.cbotipusuario, EventArgs.Empty)
+        f.cbotipusuario.SelectedIndex = 0
+        Clic(f, "btnagrlogin_Click")
         Clic(f, "btnlstlogin_Click")
+        Assert.Equal("2", Fila(g, "Usuario", tercero).Cells("Nivel").Value)
         Assert.DoesNotContain(g.Rows.Cast(Of DataGridViewRow), Function(x) Val(x.Cells("Nivel2").Value) < 2 OrElse x.Cells("Nivel").Value <> x.Cells("Nivel2").Value)
         Assert.Equal(1, Cuantas(g, "Usuario", otro))
         nivel = "1"
@@ -256,7 +263,7 @@ Public Class MaestrosTests
         Clic(f, "btnborrarlogin_Click")
         Clic(f, "btnlstlogin_Click")
         Assert.Null(Fila(g, "Usuario", otro))
-        Assert.Equal({"Usuario agregado exitosamente", "Nombre de Usuario repetido", "Usuario actualizado exitosamente",
+        Assert.Equal({"Usuario agregado exitosamente", "Nombre de Usuario repetido", "Usuario actualizado exitosamente", "Usuario agregado exitosamente",
                       "¿Confirma que desea borrar el registro seleccionado?", "Usuario eliminado exitosamente"}, Mensajes.ToArray())
     End Sub
 
