@@ -110,11 +110,11 @@ Partial Public Class RTEvents
         Dim dia As Integer
         If row.Length > 0 Then
             If row(0).ItemArray(6) = "" Then
-                MsgBox("No ha establecido una fecha de cierre", 48, Title)
+                MsgBox("No ha establecido una fecha de cierre", MsgBoxStyle.Exclamation, Title)
                 Exit Function
             End If
         Else
-            MsgBox("No ha establecido una fecha de cierre", 48, Title)
+            MsgBox("No ha establecido una fecha de cierre", MsgBoxStyle.Exclamation, Title)
             Exit Function
         End If
         ' Column 6 is the closing day. For closing day 25, the periods run from day 1 to 25 and
@@ -306,7 +306,7 @@ Partial Public Class RTEvents
         If dt.Rows.Count > 0 AndAlso IIf(dt.Rows(0).Item("codconceptolab") <> "", True, False) Then
             codconcepto = dt.Rows(0).Item("codconceptolab").ToString
         Else
-            MsgBox("No se ha definido el concepto de Horas Nocturnas", 48, Title)
+            MsgBox("No se ha definido el concepto de Horas Nocturnas", MsgBoxStyle.Exclamation, Title)
             Return False
         End If
         'CODCONLABORAL: 1.81 OBTENGO LAS HORAS NOCTURNAS
