@@ -38,7 +38,7 @@ Partial Public Class RTEvents
                 ' The text is looked up only when the part before the first "-" is numeric. For
                 ' "12-Mañana" that part is "12".
                 If IsNumeric(Strings.Left(cbonomjornada.Text, InStr(1, cbonomjornada.Text, "-") - 1)) Then
-                    dataf = CType(creardatatablews("jornadas.lstjor&val1=[nullarg]&val2=[nullarg]"), DataTable)
+                    dataf = creardatatablews("jornadas.lstjor&val1=[nullarg]&val2=[nullarg]")
                     For i = 0 To dataf.Rows.Count - 1
 
                         ' The text is matched against either the code-name field or the name; the
@@ -73,7 +73,7 @@ Partial Public Class RTEvents
 
         ' Order and duplicate checks run only when the shift already has slots. The first slot of
         ' a shift goes straight to the overlap check.
-        Dim datalistjordet As DataTable = CType(creardatatablews("jornadadet.jordeteval2&val1=" & vcodjor), DataTable)
+        Dim datalistjordet As DataTable = creardatatablews("jornadadet.jordeteval2&val1=" & vcodjor)
 
         If datalistjordet.Rows.Count > 0 Then
 
@@ -310,7 +310,7 @@ Partial Public Class RTEvents
             vcodjor = "]"
         End If
         ' llenardatagrid returns the row count as text. CDbl below needs it to be numeric.
-        reg = llenardatagrid(DataGridView1, CType(creardatatablews("jornadas.listjordet&val1=[nomjor." & vnomjor & "&val2=[codjor." & vcodjor), DataTable))
+        reg = llenardatagrid(DataGridView1, creardatatablews("jornadas.listjordet&val1=[nomjor." & vnomjor & "&val2=[codjor." & vcodjor))
         label1.Text = "Total de registros " & reg
 
         If CDbl(reg) > 0 Then

@@ -338,9 +338,9 @@ Partial Public Class RTEvents
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
-        Dim _dthorario As DataTable = CType(creardatatablews("jornadaxusuario.rangos"), DataTable)
+        Dim _dthorario As DataTable = creardatatablews("jornadaxusuario.rangos")
         Dim _dtmarcador As DataTable = CType(chelstmarcadores.DataSource, DataTable)
-        Dim _dttiempo As DataTable = CType(creardatatablews("jornadaxusuario.txh"), DataTable)
+        Dim _dttiempo As DataTable = creardatatablews("jornadaxusuario.txh")
         Dim Result As Short
 
         ' Writes the time-zone slots first, then the per-user settings, from the same schedule
@@ -390,9 +390,9 @@ Partial Public Class RTEvents
     ''' </summary>
     Function control_de_acceso()
 
-        Dim _dthorario As DataTable = CType(creardatatablews("jornadaxusuario.rangos"), DataTable)
+        Dim _dthorario As DataTable = creardatatablews("jornadaxusuario.rangos")
         Dim _dtmarcador As DataTable = CType(chelstmarcadores.DataSource, DataTable)
-        Dim _dttiempo As DataTable = CType(creardatatablews("jornadaxusuario.txh"), DataTable)
+        Dim _dttiempo As DataTable = creardatatablews("jornadaxusuario.txh")
 
 
         Dim Result As Short = sta_SetTZInfo(_dtmarcador, _dthorario)
