@@ -301,7 +301,7 @@ Partial Module Module1
             Dim Mensaje = sr.ReadToEnd()
             getResponse.Close()
         Catch WebException As WebException
-            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message.ToString())
+            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message)
             Return False
         End Try
         Return True
@@ -323,7 +323,7 @@ Partial Module Module1
             ' On failure this stays "", so callers cannot tell a failed read from an empty file.
             resp = Mensaje
         Catch WebException As WebException
-            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message.ToString())
+            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message)
         End Try
         Return resp
     End Function
@@ -350,7 +350,7 @@ Partial Module Module1
             Dim Mensaje = sr.ReadToEnd()
             getResponse.Close()
         Catch WebException As WebException
-            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message.ToString())
+            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message)
         End Try
     End Sub
 
@@ -369,7 +369,7 @@ Partial Module Module1
             getResponse.Close()
             resp = Mensaje
         Catch WebException As WebException
-            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message.ToString())
+            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message)
         End Try
         Return resp
     End Function
@@ -396,7 +396,7 @@ Partial Module Module1
                 End Using
             End Using
         Catch ex As Exception
-            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + ex.Message.ToString())
+            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + ex.Message)
         End Try
         Return New DataTable
     End Function
@@ -439,8 +439,8 @@ Partial Module Module1
             End Using
         Catch WebException As WebException
             ' Grabar error en Log Interno
-            MsgBox("error:" + WebException.Message.ToString(), MsgBoxStyle.Exclamation, Title)
-            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message.ToString())
+            MsgBox("error:" + WebException.Message, MsgBoxStyle.Exclamation, Title)
+            escribirlog(My.Application.Info.DirectoryPath + "\efnlog", "error:" + WebException.Message)
 
         End Try
         If flgpaso Then

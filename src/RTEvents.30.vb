@@ -229,7 +229,7 @@ Partial Public Class RTEvents
                 End If
             Catch ex As Exception
                 DataGridView1.Rows(i).DefaultCellStyle.BackColor = Color.FromArgb(231, 76, 60)
-                DataGridView1.Rows(i).Cells("Observaciones").Value = ex.Message.ToString
+                DataGridView1.Rows(i).Cells("Observaciones").Value = ex.Message
             End Try
         Next
     End Sub

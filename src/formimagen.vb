@@ -12,7 +12,7 @@ Public Class formimagen
                 ' Read through a stream: the image loader does not map the share path under Mono.
                 PictureBox1.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes("\\" & strComputer & "\Imagen\" & idusuario & ".jpg")))
             Catch ex As Exception
-                MsgBox("error:" & ex.Message.ToString, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Firma")
+                MsgBox("error:" & ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Firma")
             End Try
         End If
 

@@ -177,7 +177,7 @@ Partial Public Class opcionesusu
             End If
             MsgBox(Msg, MsgBoxStyle.Information, "Guardando Datos")
         Catch ex As Exception
-            MsgBox(" Error:" & ex.Message.ToString, MsgBoxStyle.Information, "Guardando Datos")
+            MsgBox(" Error:" & ex.Message, MsgBoxStyle.Information, "Guardando Datos")
             Exit Sub
         End Try
         ' Relisting refreshes the grid with the new entry and resets the button states.
@@ -208,7 +208,7 @@ Partial Public Class opcionesusu
                     ConvertBase64toFile(UrlSafeBase64Decode(datos), rutalocal)
                     System.Diagnostics.Process.Start(rutalocal)
                 Catch ex As Exception
-                    MsgBox(" Error:" & ex.Message.ToString, MsgBoxStyle.Exclamation, Title)
+                    MsgBox(" Error:" & ex.Message, MsgBoxStyle.Exclamation, Title)
                 End Try
             End If
         End If
