@@ -132,9 +132,6 @@ Partial Module Module1
             ' recex and LetraInicial2 start at 64, one below the code of "A", so the first
             ' increment gives "A"; letras stays empty until the first wrap past Z.
             recex = 64
-            Dim decimales As String
-            decimales = Application.CurrentCulture.NumberFormat.NumberDecimalSeparator
-            Dim millares As String = Application.CurrentCulture.NumberFormat.NumberGroupSeparator
             ColumnaAFormatear = ""
             letras = ""
             LetraInicial2 = 64
@@ -287,9 +284,6 @@ Partial Module Module1
             Dim f As Integer
             Dim o As Microsoft.Office.Interop.Excel.Range
             recex = 64
-            Dim decimales As String
-            decimales = Application.CurrentCulture.NumberFormat.NumberDecimalSeparator
-            Dim millares As String = Application.CurrentCulture.NumberFormat.NumberGroupSeparator
             ColumnaAFormatear = ""
             letras = ""
             LetraInicial2 = 64

@@ -56,7 +56,7 @@ Partial Module Module1
             MsgBox("No se encontró el Libro: " + SLibro, MsgBoxStyle.Exclamation, "Ruta inválida")
             Return New DataTable()
         End If
-        Dim dtFechaTxt As DataTable, dtFechaNum As DataTable, dtHoras As DataTable
+        Dim dtFechaTxt As DataTable, dtFechaNum As DataTable
         Dim Conexion As String
         Try
             ' This first read uses IMEX=0 so Jet types each column itself and date cells come back
@@ -106,7 +106,7 @@ Partial Module Module1
             MsgBox("No se encontró el Libro: " + SLibro, MsgBoxStyle.Exclamation, "Ruta inválida")
             Return New DataTable()
         End If
-        Dim dtFechaTxt As DataTable, dtFechaNum As DataTable, dtHoras As DataTable
+        Dim dtFechaTxt As DataTable, dtFechaNum As DataTable
         Dim Cnn As OleDbConnection, Cnn2 As OleDbConnection
         Dim Conexion As String
         Try

@@ -5,7 +5,6 @@ Partial Public Class RTEvents
         Dim idwErrorCode As Short
         Dim enrollnumber As Integer
         Dim dr() As DataRow
-        Dim horario As String
         Dim idx As Integer
         Dim ni As Short
         Dim nm As Short

@@ -71,7 +71,7 @@ Partial Public Class RTEvents
         End If
         Dim r As Integer = 0
         If MsgBox("¿Confirma que desea cargar el archivo a la base de datos?", MsgBoxStyle.YesNo, "Cargar datos") = MsgBoxResult.Yes Then
-            Dim lectorstr, enrrnumstr, ressultado, registrostr, idtrabstr, trabajadorstr As String
+            Dim lectorstr, enrrnumstr, ressultado, registrostr, trabajadorstr As String
             Dim fecha As DateTime
             For r = 0 To DataGridView1.RowCount - 1
                 ' The Lector, Trabajador and Fecha checks are exclusive. A row that fails one of
@@ -200,11 +200,10 @@ Partial Public Class RTEvents
             MsgBox("")
             Exit Sub
         End If
-        Dim q1, q2, q3 As String
+        Dim q2, q3 As String
         q2 = ""
         q3 = ""
         For column As Integer = 1 To DataGridView1.Columns.Count - 1
-            Dim diaQ As DateTime
             q3 = DataGridView1.Rows(0).Cells(column).Value.ToString
             q3 = q3.Replace(vbCrLf, "").Replace(vbCr, "").Replace(vbLf, "").Trim.ToUpper.Replace("'", "''")
             q2 = ""
@@ -222,7 +221,7 @@ Partial Public Class RTEvents
                 Next
             End If
             Dim valida As Boolean = False
-            Dim lectorstr, enrrnumstr, ressultado, registrostr, idtrabstr, trabajadorstr, dia As String
+            Dim lectorstr, enrrnumstr As String
             ' dtusugral must already be loaded with a nombre column. Item 1 is read as the reader
             ' and item 2 as the worker number.
             Dim miArreglo() As DataRow = dtusugral.Select(q2)
@@ -390,7 +389,6 @@ Partial Public Class RTEvents
         Dim empresa = Strings.Left(selection, InStr(1, selection, " - ") - 1)
         Dim jornada = Strings.Right(selection, selection.Length - InStr(1, selection, " - ") - 2)
 
-        Dim escalar3 As String
 
         Dim escalar1 = txtaniohorartio.Value.ToString()
         ' The month is sent with two digits, so index 3 becomes "03".

@@ -25,7 +25,7 @@ Partial Public Class opcionesusu
                 MsgBox("No ha seleccionado un registro", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Error")
                 Exit Sub
             Else
-                Dim inicio, final, descr As String
+                Dim final, descr As String
 
                 Dim id As String = DataGridView1.CurrentRow.Cells("idpermiso").Value.ToString()
                 Dim horaini2 As String = DataGridView1.CurrentRow.Cells("inicio").Value.ToString()
