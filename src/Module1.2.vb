@@ -80,17 +80,17 @@ Partial Module Module1
 #Region "Procesar"
 
     Function ejecutar_CMD_Shell(cmando As String)
-        Dim variable As String
-        Dim toone As Boolean = False
-        variable = ""
+        Dim idproceso As String
+        Dim ejecutado As Boolean = False
+        idproceso = ""
         Try
             Dim comando As Object = "cmd.exe /C"
-            variable = Shell(comando & cmando, AppWinStyle.MinimizedFocus)
-            toone = True
+            idproceso = Shell(comando & cmando, AppWinStyle.MinimizedFocus)
+            ejecutado = True
         Catch ex As Exception
             MsgBox("Error" & ex.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Error")
         End Try
-        Return toone
+        Return ejecutado
     End Function
     ''' <summary>
     ''' Returns only what the command writes to standard error; an empty string means it wrote

@@ -67,12 +67,12 @@ Partial Module Module1
             Try
                 If logo <> "" Then
                     Dim strimagen As String
-                    Dim imagnnn As Byte()
+                    Dim bytesimagen As Byte()
                     strimagen = leerfilews(Convert.ToString(logo))
-                    imagnnn = Convert.FromBase64String(UrlSafeBase64Decode(strimagen))
+                    bytesimagen = Convert.FromBase64String(UrlSafeBase64Decode(strimagen))
                     ' A fixed name, so each call overwrites the previous temporary logo.
                     logoguardado = Path.Combine(Path.GetTempPath(), "tempImage.jpg")
-                    File.WriteAllBytes(logoguardado, imagnnn)
+                    File.WriteAllBytes(logoguardado, bytesimagen)
                 End If
             Catch ex As Exception
                 logoguardado = ""
