@@ -394,7 +394,7 @@ Public Class asignarcontrato
                     valores = valores & "&val8=" & IIf(txtaporteeps.Text = "", "[nullarg.", txtaporteeps.Text)
 
                     ' For a worker not yet saved (no codusuario), the worker's own save inserts
-                    ' the template (RTEvents.9), so it is inserted here only for a saved worker.
+                    ' the template (RTEvents.AgregarTrabajador), so it is inserted here only for a saved worker.
                     If codusuario <> "" Then
                         ejecutarcomandows("contratos.insetcontr" & valores, "Contrato agregado")
                         ' The new template's code is read back as the latest contract code, so

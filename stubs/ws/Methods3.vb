@@ -1069,7 +1069,7 @@ Public Module Methods3
         AddMethod("asist.incumpxfechaxusu", AddressOf IncumpXFecha)
         AddMethod("asist.lsttardanza1", AddressOf LstTardanza)
 
-        ' month processing (RTEvents.25): punches of the month are marked processed when pass 2 ends
+        ' month processing (RTEvents.ProcesarMes): punches of the month are marked processed when pass 2 ends
         AddMethod("asist.sincroprepare", Function(r) Wr(r, "UPDATE marcacion SET procesado = 0" & MonthWhere))
         AddMethod("asist.sincrocomp1", AddressOf SincroComp)
         AddMethod("asist.sincro1", AddressOf Sincro)
