@@ -286,12 +286,9 @@ Partial Module Module1
             If oExcel IsNot Nothing Then oExcel.Quit()
         Catch ex As Exception
         End Try
-        Try
-            If oHoja IsNot Nothing Then releaseObject(oHoja)
-            If oLibro IsNot Nothing Then releaseObject(oLibro)
-            If oExcel IsNot Nothing Then releaseObject(oExcel)
-        Catch ex As Exception
-        End Try
+        If oHoja IsNot Nothing Then releaseObject(oHoja)
+        If oLibro IsNot Nothing Then releaseObject(oLibro)
+        If oExcel IsNot Nothing Then releaseObject(oExcel)
     End Sub
 
 End Module

@@ -514,9 +514,7 @@ Partial Public Class RTEvents
         ' again.
         If rutafirma <> "" Then
             Dim anterior As System.Drawing.Image = btnfirma.BackgroundImage
-            Using img As System.Drawing.Image = System.Drawing.Image.FromFile(rutafirma)
-                btnfirma.BackgroundImage = New System.Drawing.Bitmap(img)
-            End Using
+            btnfirma.BackgroundImage = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(rutafirma)))
             If anterior IsNot Nothing Then anterior.Dispose()
             btnfirma.Text = ""
         End If

@@ -53,7 +53,7 @@ Partial Public Class RTEvents
                         tquery2 = ""
                         tquery = ""
                         Dim tquery3 As String = ""
-                        Dim mfallo As Boolean = False
+                        Dim huboerror As Boolean = False
                         ' Index 13 is the whole-year entry and index 0 is the placeholder rejected
                         ' above, so this branch only sees indexes 1 to 12.
                         If cbomeshorario.SelectedIndex <> 13 Then
@@ -178,7 +178,7 @@ Partial Public Class RTEvents
                                         End If
                                     End If
                                 Catch ex As Exception
-                                    mfallo = True
+                                    huboerror = True
                                 End Try
                             Next
                             ' Runs only in month mode, after all add calls, with the month as two
@@ -216,13 +216,13 @@ Partial Public Class RTEvents
                                         Next
                                     End If
                                 Catch ex As Exception
-                                    mfallo = True
+                                    huboerror = True
                                 End Try
                             Next
 
                         End If
                         ' A warning replaces this message when rows were skipped by the catches above.
-                        If mfallo Then
+                        If huboerror Then
                             MsgBox("No se pudieron guardar todos los registros", MsgBoxStyle.Exclamation, Title)
                         Else
                             MsgBox("Datos actualizados", MsgBoxStyle.Information, Title)

@@ -354,21 +354,15 @@ Partial Public Class RTEvents
             cboeps.Enabled = False
             txtaporteeps.Enabled = False
             Dim dtpor As DataTable = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.0804")
-            aportess = ""
-            If dtpor.Rows.Count > 0 Then
-                aportess = dtpor.Rows(0)("porcentaje").ToString
-            End If
+            aportess = If(dtpor.Rows.Count > 0, dtpor.Rows(0)("porcentaje").ToString, "")
             txtaporteessalud.Text = aportess
             txtaporteeps.Text = "0"
         Else
             cboeps.Enabled = True
             txtaporteeps.Enabled = True
 
-            Dim dtporsalud As DataTable = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.00001")
-            aportesssalud = ""
-            If dtporsalud.Rows.Count > 0 Then
-                aportesssalud = dtporsalud.Rows(0)("porcentaje").ToString
-            End If
+            Dim dtpor As DataTable = creardatatablews("conceptoslab.conlabporcent&codconlab=[codconlab.00001")
+            aportesssalud = If(dtpor.Rows.Count > 0, dtpor.Rows(0)("porcentaje").ToString, "")
             txtaporteessalud.Text = aportesssalud
         End If
     End Sub
