@@ -137,11 +137,11 @@ inicio:
         Dim codcontr As String = "0"
         If asignarcontrato.cbocategoria.SelectedValue = 2 Then
             If asignarcontrato.cbocontrato.SelectedValue = 0 Then
-                If creardatatablews("contratos.lstcont&codcont=[]&desccont=[desccont." & asignarcontrato.txtdesccontrato.Text & "&codcont2=[]").Rows.Count > 0 Then
+                If creardatatablews("contratos.lstcont&codcont=[]&desccont=[desccont." & Uri.EscapeDataString(asignarcontrato.txtdesccontrato.Text) & "&codcont2=[]").Rows.Count > 0 Then
                     MsgBox("Descripcion de contrato repetida", MsgBoxStyle.Exclamation, "Agregando Contrato")
                     Exit Sub
                 End If
-                Dim param2 As String = "&val1=" & asignarcontrato.txtdesccontrato.Text
+                Dim param2 As String = "&val1=" & Uri.EscapeDataString(asignarcontrato.txtdesccontrato.Text)
                 param2 += "&val2=" & asignarcontrato.cbotipplanilla.SelectedValue.ToString
                 param2 += "&val3=" & asignarcontrato.cboregpens.SelectedValue.ToString
                 param2 += "&val4=" & asignarcontrato.cboregsalud.SelectedValue.ToString
@@ -167,7 +167,7 @@ inicio:
         parametros += "&val6=" & (asignarcontrato.txtncuenta.Text)
         parametros += "&val7=" & (asignarcontrato.txtsueldo.Text)
         parametros += "&val8=" & IIf(asignarcontrato.txtmovilidad.Text = "", "0", asignarcontrato.txtmovilidad.Text)
-        parametros += "&val9=" & IIf(asignarcontrato.cbocategoria.Text = "", "", asignarcontrato.cbocategoria.SelectedValue.ToString)
+        parametros += "&val9=" & If(asignarcontrato.cbocategoria.Text = "", "", asignarcontrato.cbocategoria.SelectedValue.ToString)
         parametros += "&val10=" & (cusu)
         parametros += "&val11=" & niveleduc
 

@@ -9,7 +9,7 @@ Partial Public Class RTEvents
         End If
         If txtdescripcontrato.Text = "" Then
             MsgBox("No ha ingresado una descripcion para definir al contrato", MsgBoxStyle.Exclamation, "Agregando Contrato")
-        ElseIf creardatatablews("contratos.lstcont&desccont=[desccont." & txtdescripcontrato.Text & "&codcont=[nullarg]&codcont2=[nullarg]").Rows.Count.ToString > 0 Then
+        ElseIf creardatatablews("contratos.lstcont&desccont=[desccont." & Uri.EscapeDataString(txtdescripcontrato.Text) & "&codcont=[nullarg]&codcont2=[nullarg]").Rows.Count.ToString > 0 Then
             MsgBox("Descripcion de contrato repetida", MsgBoxStyle.Exclamation, "Agregando Contrato")
         ElseIf cbotipplanilla.Text = "" Then
             MsgBox("No ha ingresado el tipo de planilla", MsgBoxStyle.Exclamation, "Agregando Contrato")
@@ -200,7 +200,7 @@ Partial Public Class RTEvents
             Exit Sub
         End If
         Dim cad As String
-        cad = "contratos.updcont&val1=" & DataGridView1.CurrentRow.Cells.Item("descripcion").Value.ToString
+        cad = "contratos.updcont&val1=" & Uri.EscapeDataString(DataGridView1.CurrentRow.Cells.Item("descripcion").Value.ToString)
         ' A zero or empty code or rate cell is sent as the null marker instead of 0.
         cad = cad & "&val2=" & IIf(Val(DataGridView1.CurrentRow.Cells.Item("codtipplanilla").Value) = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("codtipplanilla").Value.ToString)
         cad = cad & "&val3=" & IIf(Val(DataGridView1.CurrentRow.Cells.Item("codregimenpensionario").Value) = 0, "[nullarg", DataGridView1.CurrentRow.Cells.Item("codregimenpensionario").Value.ToString)

@@ -338,10 +338,9 @@ Public Class asignarcontrato
             End If
 
             'valida un minimo de 1 mes para ingreso de contrato
-            If DateDiff(DateInterval.Month, dtpfingreso.Value, dtpfcese.Value) = 0 Then
-                ' Reached when both dates fall in the same calendar month. DateDiff counts month
-                ' boundaries crossed, not elapsed time: 31/01→01/02 gives 1 and passes, while
-                ' 01/03→31/03 gives 0 and is rejected.
+            If dtpfcese.Value.Date.AddDays(1) < dtpfingreso.Value.Date.AddMonths(1) Then
+                ' The end day counts as worked: 01/03→31/03 is a month and passes, while
+                ' 31/01→01/02 is rejected.
                 MsgBox("El rango de ingreso y cese es muy corto", vbExclamation, Title)
                 dtpfcese.Focus()
                 Exit Sub
@@ -358,7 +357,7 @@ Public Class asignarcontrato
                         Exit Sub
                     End If
                     ' Template descriptions must be unique, so an existing match stops the insert.
-                    If creardatatablews("contratos.lstcont" & "&codcont=[]" & "&desccont=[desccont." & txtdesccontrato.Text & "&codcont2=[]").Rows.Count > 0 Then
+                    If creardatatablews("contratos.lstcont" & "&codcont=[]" & "&desccont=[desccont." & Uri.EscapeDataString(txtdesccontrato.Text) & "&codcont2=[]").Rows.Count > 0 Then
                         MsgBox("Descripcion de contrato repetida", MsgBoxStyle.Exclamation, "Agregando Contrato")
                         Exit Sub
                     End If
@@ -379,7 +378,7 @@ Public Class asignarcontrato
                         MsgBox("No ha seleccionado una EPS", MsgBoxStyle.Exclamation, "Agregando Contrato")
                         Exit Sub
                     End If
-                    valores = "&val1=" & txtdesccontrato.Text & "&val2=" & cbotipplanilla.SelectedValue.ToString & "&val3=" & cboregpens.SelectedValue.ToString & "&val4=" & cboregsalud.SelectedValue.ToString
+                    valores = "&val1=" & Uri.EscapeDataString(txtdesccontrato.Text) & "&val2=" & cbotipplanilla.SelectedValue.ToString & "&val3=" & cboregpens.SelectedValue.ToString & "&val4=" & cboregsalud.SelectedValue.ToString
                     If cboregsalud.SelectedValue = 1 Then
                         ' "[nullarg." is the token sent for a missing value. It is used for the
                         ' EPS under regimen 1 and for any empty percentage.

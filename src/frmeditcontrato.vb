@@ -171,7 +171,7 @@ Public Class frmeditcontrato
 
         End If
 
-        If creardatatablews("contratos.lstcont&codcont2=[codcont2." & codcontrato & "&codcont=[]&desccont=[desccont." & txtdescripcontrato.Text).Rows.Count.ToString > 0 Then
+        If creardatatablews("contratos.lstcont&codcont2=[codcont2." & codcontrato & "&codcont=[]&desccont=[desccont." & Uri.EscapeDataString(txtdescripcontrato.Text)).Rows.Count.ToString > 0 Then
 
             MsgBox("Descripcion de contrato repetida", MsgBoxStyle.Exclamation, "Agregando Contrato")
             Exit Sub
@@ -202,7 +202,7 @@ Public Class frmeditcontrato
 
         Dim bandera As Boolean = False
         Dim sql As String
-        sql = "contratos.updcont&val1=" & txtdescripcontrato.Text
+        sql = "contratos.updcont&val1=" & Uri.EscapeDataString(txtdescripcontrato.Text)
         sql = sql & "&val2=" & cbotipplanilla.SelectedValue.ToString
         sql = sql & "&val3=" & cboregpens.SelectedValue.ToString
         sql = sql & "&val4=" & cboregsalud.SelectedValue.ToString

@@ -160,7 +160,7 @@ Public Class MaestrosTests
     Public Sub ContratosSeListanAgreganEditanYBorran()
         Dim f = Abrir(2)
         Dim g = f.DataGridView1
-        Dim nombre = Nuevo("Contrato"), otro = Nuevo("Contrato")
+        Dim nombre = Nuevo("Contrato"), otro = Nuevo("Contrato & Cia")
         For Each descripcion In {nombre, Nuevo("Contrato"), nombre}
             ElegirRegimenes(f)
             f.txtdescripcontrato.Text = descripcion
@@ -184,7 +184,7 @@ Public Class MaestrosTests
         Assert.Equal(otro, r.Cells("descripcion").Value)
         Clic(f, "btnlstcontrato_Click")
         Assert.Equal("AFP Integra", Fila(g, "descripcion", otro).Cells("Regn.Pensionario").Value)
-        Dim guardado = Nuevo("Contrato")
+        Dim guardado = Nuevo("Contrato & Hijos")
         Fila(g, "descripcion", otro).Cells("descripcion").Value = guardado
         Clic(f, "btnguardarcontrato_Click")
         Clic(f, "btnlstcontrato_Click")
