@@ -50,6 +50,7 @@ Public Class JsonToDataTable
 
             Next
 
+            If jsonString.IndexOf("]", jEndPosition) < 0 Then Exit While
             jSize = jsonString.IndexOf("]", jEndPosition) + 5
         End While
 

@@ -57,14 +57,16 @@ Partial Public Class RTEvents
                             End If
                         End If
                         If Not dtusulector.Rows(j)("Huella2") Is Nothing Then Huella2 = dtusulector.Rows(j)("Huella2")
-                        ' A row whose DNI already appears in the Nombre column is skipped, so a
-                        ' user stored on several readers is added only once.
-                        If dtusugeenral.Select("Nombre like '%" & dtusulector.Rows(j)("DNI") & "%'").Length = 0 Then
+                        ' A row whose DNI already stands in the Nombre column is skipped, so a
+                        ' user stored on several readers is added only once. Quotes are doubled
+                        ' so a name like O'Neil stays a valid Select filter.
+                        If dtusugeenral.Select("Nombre = '" & dtusulector.Rows(j)("DNI").ToString.Replace("'", "''") & "'").Length = 0 Then
                             ' Id Trabajador takes the user's position in the merged list, and
                             ' every merged user is marked active.
                             dtusugeenral.Rows.Add(dtusugeenral.Rows.Count.ToString, dtusulector.Rows(j)("DNI"), Ind_Huella2, Huella2, dtusulector.Rows(j)("Contraseña"), "Si")
                         End If
                     Catch ex As Exception
+                        MsgBox("Error: " + ex.Message, MsgBoxStyle.Exclamation, "error")
                     End Try
                 End If
             Next

@@ -417,15 +417,15 @@ Partial Public Class RTEvents
         Dim strid As String = ""
 
         ' Only the first checked reader is used; any further checked readers are ignored.
-        For i As Integer = 0 To chelstmarcadores.CheckedItems.Count - 1
+        For i As Integer = 0 To chlstlector.CheckedItems.Count - 1
 
 
-            strid = chelstmarcadores.CheckedItems(i).Row.ItemArray(1).ToString 'recupero el campo id del objeto drv de la tabla temporal "tablatxt"
+            strid = chlstlector.CheckedItems(i).Row.ItemArray(1).ToString 'recupero el campo id del objeto drv de la tabla temporal "tablatxt"
             Exit For
         Next
 
 
-        lobjregistros = chelstmarcadores.DataSource
+        lobjregistros = chlstlector.DataSource
         ' The id goes into a DataTable.Select filter, so it must match idmarcador exactly. No
         ' match, or an empty table, stops before any connection.
         Dim lMatches() As DataRow = lobjregistros.Select("idmarcador='" & strid & "'")

@@ -293,8 +293,8 @@ Partial Public Class RTEvents
             End If
             'validando asignacion familiar
             If DataGridView1.Columns.Contains("asigfam") Then
-                ' Both checks keep DBNull and empty values away from the comparison with 1.
-                If dr.Cells("asigfam").Value <> "" AndAlso dr.Cells("asigfam").Value.ToString <> "" Then
+                ' Convert.ToString keeps DBNull and empty values away from the comparison with 1.
+                If Convert.ToString(dr.Cells("asigfam").Value) <> "" Then
                     If dr.Cells("asigfam").Value = 1 Then
                         dr.Cells("Asig.Fam.").Value = True
                     End If
@@ -329,8 +329,9 @@ Partial Public Class RTEvents
             msg &= "Error: Huella invalida o en blanco"
         End If
         ' In the fingerprint-only path, the template is written and the worker's fingerprint flag
-        ' is set to 1; the worker record itself is not added.
+        ' is set to 1; the worker record itself is not added. An empty template writes nothing.
         If solohuella = True Then
+            If msg <> "" Then Return msg
             escribirhuellaws(enrollnum, huella)
             ejecutarcomandows("usuarios.updhuella&val1=1&val2=" & enrollnum, "")
             Return "Se Actualizo huella"

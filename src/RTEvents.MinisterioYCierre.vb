@@ -140,7 +140,7 @@ Partial Public Class RTEvents
         sql = sql & "&file1=files"
         ' When nothing comes back, the grid keeps no decoration and the record count label is left
         ' as it was.
-        Dim r As Int16 = llenardatagrid(DataGridView1, creardatatablews(sql))
+        Dim r As Integer = llenardatagrid(DataGridView1, creardatatablews(sql))
         If r > 0 Then
             If DataGridView1.Columns.Contains("Registro") Then
                 DataGridView1.Columns("Registro").HeaderText = "Fecha"

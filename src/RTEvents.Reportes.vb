@@ -199,7 +199,7 @@ Partial Public Class RTEvents
             sql &= "&fec2=[dfec2." & Format(DateTimePicker2.Value, "dd/MM/yyyy")
         Else
             sql &= "&fec1=[dfec." & Format(DateTimePicker3.Value, "dd/MM/yyyy")
-            sql &= "&dfec2=[fec]"
+            sql &= "&fec2=[dfec]"
         End If
         If cbotrabajador.Text <> "Seleccione" AndAlso cbotrabajador.Text <> "" AndAlso cbotrabajador.Text.Contains("-") Then
             sql &= "&usu=[codusu2." & Microsoft.VisualBasic.Left(cbotrabajador.Text, InStr(1, cbotrabajador.Text, "-") - 1)

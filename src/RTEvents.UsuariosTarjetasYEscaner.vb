@@ -24,9 +24,8 @@ Partial Public Class RTEvents
         ' Passes idfing as the privilege argument, so users added here always get privilege 1.
         ' Convert.ToInt32 throws if idusu is not numeric.
         If lstaxCZKEM1(0).SSR_SetUserInfo(iMachineNumber, Convert.ToInt32(idusu), nomb, contr, idfing, flagEnabled) Then
-            ' The finger index comes from cmbIdx.Text, the combo that Conectar_usb fills with USB
-            ' device indexes.
-            lstaxCZKEM1(0).SetUserTmpExStr(iMachineNumber, Convert.ToInt32(idusu), Convert.ToInt32(cmbIdx.Text), 0, huella)
+            ' The template goes to the finger given in indhuella.
+            lstaxCZKEM1(0).SetUserTmpExStr(iMachineNumber, Convert.ToInt32(idusu), Convert.ToInt32(indhuella), 0, huella)
         Else
             Dim idwErrorCode As Integer = Nothing
             lstaxCZKEM1(0).GetLastError(idwErrorCode)
@@ -477,8 +476,9 @@ finlectura:
         ' selected index, so this must run first.
         cmbIdx.Items.Clear()
         Dim ret As Integer = zkfperrdef.ZKFP_ERR_OK
-        zkfp2.Init()
-        If (ret = zkfp2.Init()) = zkfperrdef.ZKFP_ERR_OK Then
+        ' A library left initialised by an earlier connect answers ALREADY_INIT, which is no failure.
+        ret = zkfp2.Init()
+        If ret = zkfperrdef.ZKFP_ERR_OK Or ret = zkfperrdef.ZKFP_ERR_ALREADY_INIT Then
             Dim nCount As Integer = zkfp2.GetDeviceCount()
             If nCount > 0 Then
                 For i As Integer = 0 To nCount - 1
@@ -580,9 +580,11 @@ finlectura:
 
         fpt = New Thread(AddressOf DoCapture)
         fpt.IsBackground = True
+        ' Cleared before the thread starts, so a stop flag left by an earlier disconnect cannot end
+        ' the new capture loop at once.
+        bIsTimeToDie = False
         fpt.Start()
 
-        bIsTimeToDie = False
         textRes.AppendText("Open succ" & vbLf)
     End Sub
     Private Sub DoCapture()

@@ -6,7 +6,7 @@ Partial Public Class opcionesusu
 
         ' This only reacts while the grid is showing justifications, detected by the first column
         ' header, and the current row has an id.
-        If Me.DataGridView1.Columns(0).HeaderText = "idjustificacion" And Convert.ToString(DataGridView1.CurrentRow.Cells(0).Value) <> "" Then
+        If Me.DataGridView1.ColumnCount > 0 AndAlso Me.DataGridView1.Columns(0).HeaderText = "idjustificacion" AndAlso Convert.ToString(DataGridView1.CurrentRow?.Cells(0).Value) <> "" Then
             If e.KeyCode = Keys.C Then
                 If Me.OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Dim nomarchi, extension As String
@@ -217,6 +217,7 @@ Partial Public Class opcionesusu
                     Else
                         MsgBox("La fecha de permiso no tiene el formato de fecha", MsgBoxStyle.Exclamation, Title)
                         fch = ""
+                        Exit Sub
                     End If
                     ff = DataGridView1.CurrentRow.Cells("fecha3").Value
                     ejecutarcomandows("compensacion.updcomp&val1=" & fch & "&val2=01/01/1900 " & inicomp & "&val3=01/01/1900 " & fincomp & "&val4=" & Uri.EscapeDataString(desccomp) & "&val5=" & ff.ToString("dd/MM/yyyy") & "&val6=" & codcomp, "Compensacion actualizada")

@@ -59,17 +59,17 @@ Public Class LectoresTests
 
     <Fact>
     Public Sub OrdenaLosIdsDeLosUsuariosDeDosLectores()
-        Dim archivo = Terminal("USER|5|Ana|11|0|1|", "USER|9|Bea|22|0|1|")
+        Dim archivo = Terminal("USER|5|Ana|11|0|1|", "USER|9|O'Neil|22|0|1|")
         ' The second reader is the seeded "Lector USB" (no ip, port 0), which the stand-in terminal reads from "_0.txt".
         Dim otro = Path.Combine(Path.GetDirectoryName(archivo), "_0.txt")
-        File.WriteAllLines(otro, {"USER|3|Caro|33|0|1|"})
+        File.WriteAllLines(otro, {"USER|3|Ana Maria|33|0|1|"})
         Dim f = ConLector("chlstlector")
         f.chlstlector.SetItemChecked(CType(f.chlstlector.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) r("ip").ToString = ""), True)
         f.cbosincroaccion.SelectedIndex = 6
         Clic(f, "Accion_Click")
         For Each lector In {archivo, otro}
             Dim usuarios = File.ReadAllLines(lector).Where(Function(l) l.StartsWith("USER|")).OrderBy(Function(l) l).ToArray()
-            Assert.Equal({"USER|0|Caro|33|0|1|", "USER|1|Ana|11|0|1|", "USER|2|Bea|22|0|1|"}, usuarios)
+            Assert.Equal({"USER|0|Ana Maria|33|0|1|", "USER|1|Ana|11|0|1|", "USER|2|O'Neil|22|0|1|"}, usuarios)
         Next
 
         f.Close()
@@ -154,7 +154,7 @@ Public Class LectoresTests
         Dim ayer = Date.Today.AddDays(-1)
         Terminal("USER|77|Reloj|1|0|1|", "LOG|77|1|0|" & ayer.ToString("yyyy-MM-dd") & " 08:00:00|0")
         Dim enroll = TrabajadorConHuella("")
-        Dim f = ConLector("chelstmarcadores")
+        Dim f = ConLector("chlstlector")
         f.cbosincroaccion.SelectedIndex = 2
         Dim l As CheckedListBox = f.chlstlector
         l.SelectedIndex = CType(l.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) r("ip").ToString = "127.0.0.1")

@@ -23,6 +23,15 @@ Public Class Module1Tests
         Dim dt = New JsonToDataTable().ConvertJsonToDataTable("{" & vbLf & """status"": ""0""," & vbLf & """items"": []" & vbLf & "}")
         Assert.Equal(0, dt.Columns.Count)
         Assert.Equal(0, dt.Rows.Count)
+        ' A reply cut off before its closing bracket ends, with an error, instead of looping.
+        Dim cortada As New Threading.Thread(Sub()
+                                                Try
+                                                    Call New JsonToDataTable().ConvertJsonToDataTable("{""status"": ""0"", ""items"": [{""a"":""1""}")
+                                                Catch
+                                                End Try
+                                            End Sub) With {.IsBackground = True}
+        cortada.Start()
+        Assert.True(cortada.Join(5000))
     End Sub
 
     <Fact>

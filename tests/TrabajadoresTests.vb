@@ -84,9 +84,14 @@ Public Class TrabajadoresTests
         Invocar(a, "cbocontrato_SelectionChangeCommitted", a.cbocontrato, EventArgs.Empty)
         a.txtdesccontrato.Text = contrato
         ElegirRegimenes(a)
-        a.dtpfingreso.Value = Today.AddMonths(-1)
-        a.dtpfcese.Value = Today.AddMonths(11)
+        Dim mes = Today.AddDays(1 - Today.Day)
+        a.dtpfingreso.Value = mes.AddDays(-3)
+        a.dtpfcese.Value = mes.AddDays(2)
         a.txtsueldo.Text = "1500"
+        Clic(a, "btnaceptar_Click")
+        Assert.Equal({"El rango de ingreso y cese es muy corto"}, Mensajes.ToArray())
+        a.dtpfingreso.Value = mes
+        a.dtpfcese.Value = mes.AddMonths(1).AddDays(-1)
         Clic(a, "btnaceptar_Click")
         Clic(f, "btnagusu_Click")
         f.txtagnomb.Text = nombre
@@ -99,7 +104,7 @@ Public Class TrabajadoresTests
         Using w As New Net.WebClient
             Assert.Equal(UrlSafeBase64Encode("SHVlbGxhIGRlIHBydWViYQ=="), w.DownloadString(ws.Url & "ophuella.php?idusu=" & r.Cells("Id Trabajador").Value.ToString))
         End Using
-        Assert.Equal("No ha seleccionado una firma, ¿desea continuar sin Firma?", Mensajes(0))
+        Assert.Equal({"El rango de ingreso y cese es muy corto", "No ha seleccionado una firma, ¿desea continuar sin Firma?"}, Mensajes.Take(2))
         Assert.Equal("Nombre de usuario repetido", Mensajes.Last())
     End Sub
 
@@ -114,6 +119,10 @@ Public Class TrabajadoresTests
             f.txtagnomb.Text = nombre
             f.txtagdni.Text = New Random().Next(10000000, 99999999).ToString
             ElegirLugares(f, l)
+            If nombre Is nombres(0) Then
+                Clic(f, "asignarcontrato_Click")
+                ElegirRegimenes(veltavia.My.MyProject.Forms.asignarcontrato)
+            End If
             Clic(f, "btnagusu_Click")
         Next
         Assert.Equal({"NO True", "NO False"}, nombres.Select(Function(n) Listar(f, n)).Select(Function(r) r.Cells("Huella").Value.ToString & " " &
@@ -260,6 +269,7 @@ Public Class TrabajadoresTests
         Assert.Equal("Cita medica", o.DataGridView1.Rows(0).Cells("descripcion").Value)
         Clic(o, "btnborrarjust_Click")
         Assert.Equal(0, o.DataGridView1.Rows.Count)
+        Invocar(o, "DataGridView1_KeyDown", o.DataGridView1, New KeyEventArgs(Keys.C))
         Assert.Equal({"No se ha seleccionado imagen desea continuar?", "Justificacion agregado exitosamente", "El rango de hoas ingresado se cruza con uno existente",
                       "No ha ingresado una descripcion", "¿Confirma que desea borrar la justificacion en seleccion?", "Justificacion eliminada exitosamente"}, Mensajes.ToArray())
     End Sub
@@ -282,9 +292,11 @@ Public Class TrabajadoresTests
         o.dtpfincomp.Value = Today.AddHours(8.5)
         Clic(o, "btnagregarcomp_Click")
         Assert.Equal(1, o.DataGridView1.Rows.Count)
+        o.DataGridView1.Rows(0).Cells("fecha").Value = "fecha"
+        Clic(o, "btnguardarcomp_Click")
         Clic(o, "btnborrarcomp_Click")
         Assert.Equal(0, o.DataGridView1.Rows.Count)
-        Assert.Equal({"El tiempo a compensar es mayor a las horas extras", "Compensacion agregada exitosamente",
+        Assert.Equal({"El tiempo a compensar es mayor a las horas extras", "Compensacion agregada exitosamente", "La fecha de permiso no tiene el formato de fecha",
                       "¿Confirma que desea borrar la compensacion en seleccion?", "Compensacion eliminada exitosamente"}, Mensajes.ToArray())
     End Sub
 
@@ -343,8 +355,11 @@ Public Class TrabajadoresTests
         Clic(f, "btnimportusu_Click")
         Clic(f, "btnimportusu_Click")
         Assert.Contains("El ID de usuario ya existe", Convert.ToString(f.DataGridView1.Rows(0).Cells("Observaciones").Value))
-        tabla.Rows(0)("Huella2") = "UExBTlRJTExBMg=="
+        tabla.Rows(0)("Huella2") = ""
         f.chksolohuella.Checked = True
+        Clic(f, "btnimportusu_Click")
+        Assert.Contains("Error: Huella invalida o en blanco", Convert.ToString(f.DataGridView1.Rows(0).Cells("Observaciones").Value))
+        tabla.Rows(0)("Huella2") = "UExBTlRJTExBMg=="
         Clic(f, "btnimportusu_Click")
         Dim r = Listar(f, nombre)
         Assert.True(r IsNot Nothing, String.Join(" / ", Mensajes))
