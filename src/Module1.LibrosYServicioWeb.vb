@@ -180,35 +180,37 @@ Partial Module Module1
         ' The sheet argument is not used; only the first worksheet is changed.
         xlHoja = workbook1.Sheets(1)
 
-        ' An empty cell's Value is Nothing, which equals "" here, so blank cells count as empty.
-        If Not (xlHoja.Cells(2, 1).Value = "") Then
+        ' Each cell is read as text, so a blank cell counts as empty and a number or date is
+        ' compared without a cast.
+        If Not (Convert.ToString(xlHoja.Cells(2, 1).Value) = "") Then
             ' Each check reads the cell just written by the step before, so the order matters. If
             ' A2 has any value, B2 through H2 all become "a". If only C2 has one, D2 through H2
             ' do.
             xlHoja.Cells(2, 2).Value = "a"
         End If
-        If Not (xlHoja.Cells(2, 2).Value = "") Then
+        If Not (Convert.ToString(xlHoja.Cells(2, 2).Value) = "") Then
             xlHoja.Cells(2, 3).Value = "a"
         End If
-        If Not (xlHoja.Cells(2, 3).Value = "") Then
+        If Not (Convert.ToString(xlHoja.Cells(2, 3).Value) = "") Then
             xlHoja.Cells(2, 4).Value = "a"
         End If
-        If Not (xlHoja.Cells(2, 4).Value = "") Then
+        If Not (Convert.ToString(xlHoja.Cells(2, 4).Value) = "") Then
             xlHoja.Cells(2, 5).Value = "a"
         End If
-        If Not (xlHoja.Cells(2, 5).Value = "") Then
+        If Not (Convert.ToString(xlHoja.Cells(2, 5).Value) = "") Then
             xlHoja.Cells(2, 6).Value = "a"
         End If
-        If Not (xlHoja.Cells(2, 6).Value = "") Then
+        If Not (Convert.ToString(xlHoja.Cells(2, 6).Value) = "") Then
             xlHoja.Cells(2, 7).Value = "a"
         End If
-        If Not (xlHoja.Cells(2, 7).Value = "") Then
+        If Not (Convert.ToString(xlHoja.Cells(2, 7).Value) = "") Then
             xlHoja.Cells(2, 8).Value = "a"
         End If
         workbook1.Save()
         workbook1.Close()
+        xlappre.Quit()
         ' The worksheet, workbook and application COM references are released in that order, after
-        ' the save and close.
+        ' the save, close and quit.
         System.Runtime.InteropServices.Marshal.ReleaseComObject(xlHoja)
         System.Runtime.InteropServices.Marshal.ReleaseComObject(workbook1)
         System.Runtime.InteropServices.Marshal.ReleaseComObject(xlappre)

@@ -144,13 +144,21 @@ Partial Public Class RTEvents
                 If DataGridView1.Columns.Contains("Estado Civ.2") Then If row.Cells("Estado Civ.2").Value <> "" Then row.Cells("Estado Civ.").Value = row.Cells("Estado Civ.2").Value
                 If DataGridView1.Columns.Contains("Cargo2") Then If row.Cells("Cargo2").Value <> "" Then row.Cells("Cargo").Value = row.Cells("Cargo2").Value
                 If DataGridView1.Columns.Contains("Cargo2") Then If row.Cells("Activo2").Value <> "" Then row.Cells("Activo").Value = row.Cells("Activo2").Value
-                If DataGridView1.Columns.Contains("Fecha Nac.") Then If row.Cells("Fecha Nac.").Value <> "" Then row.Cells("Fecha Nac.").Value = row.Cells("Fecha Nac.2").Value
+                If DataGridView1.Columns.Contains("Fecha Nac.2") Then If row.Cells("Fecha Nac.2").Value <> "" Then row.Cells("Fecha Nac.").Value = row.Cells("Fecha Nac.2").Value
                 If DataGridView1.Columns.Contains("asigfam") Then If row.Cells("asigfam").Value <> "" AndAlso row.Cells("asigfam").Value = 1 Then row.Cells("Asig.Fam.").Value = True
 
-                row.Cells("Observaciones").Value = "| El contrato ha vencido"
-                row.DefaultCellStyle.BackColor = Color.Red
-                row.DefaultCellStyle.BackColor = Color.Orange
-                row.Cells("Observaciones").Value = "| El contrato esta por vencer"
+                ' The end-date colouring of the listing is applied again: red once the end date
+                ' has passed, orange when fewer than 6 days are left.
+                If DataGridView1.Columns.Contains("Fecha Cese2") AndAlso row.Cells("Fecha Cese2").Value <> "" Then
+                    Dim fechacese As Date = Date.ParseExact(row.Cells("Fecha Cese2").Value, "dd/MM/yyyy", Nothing)
+                    If Date.Now > fechacese Then
+                        row.Cells("Observaciones").Value = "| El contrato ha vencido"
+                        row.DefaultCellStyle.BackColor = Color.Red
+                    ElseIf DateDiff(DateInterval.Day, Date.Now, fechacese) < 6 Then
+                        row.DefaultCellStyle.BackColor = Color.Orange
+                        row.Cells("Observaciones").Value = "| El contrato esta por vencer"
+                    End If
+                End If
                 If Not row.Cells("Id Trabajador").Value Is Nothing AndAlso Not row.Cells("Id Trabajador").Value.ToString = "" Then
                     ' Huella shows SI when reading <id> returns any text, and NO when it
                     ' returns nothing.

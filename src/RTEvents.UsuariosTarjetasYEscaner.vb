@@ -195,11 +195,11 @@ pintabor:
             lstaxCZKEM1(0).EnableDevice(iMachineNumber, True) 'enable the device
             lstaxCZKEM1(0).Disconnect() '<--- Disconnect
             bIsConnected = False
-
+        Else
+            msg += "No se pudo conectar al lector: " + iplector + ""
         End If
 
-        ' Errors are returned rather than shown. A failed connection adds nothing, so an empty
-        ' result alone does not prove the rows were deleted.
+        ' Errors are returned rather than shown, a failed connection among them.
         Return msg
 
 

@@ -112,10 +112,10 @@ Public Class formhoraextra
                     ' 01:30:00".
                     fechaconc = Convert.ToDateTime("1900/01/01 " & dtphoraextra.Value.ToString("HH:mm:ss")).AddDays(sigdia1).ToString("dd/MM/yyyy HH:mm:ss")
                     horaconv = Convert.ToDateTime("1900/01/01 " & hora).AddDays(sigdia1).ToString("dd/MM/yyyy HH:mm:ss")
-                    ' This recomputes lblsegundos at save time and replaces whatever value the
-                    ' change handlers had shown.
-                    If dtphoraextra.Value > Convert.ToDateTime(lblingresov.Text) Then
-                        lblsegundos.Text = (dtphoraextra.Value - Convert.ToDateTime(lblingresov.Text)).TotalSeconds.ToString()
+                    ' This recomputes lblsegundos at save time with the entry rule of the change
+                    ' handlers: only arriving before the scheduled entry counts.
+                    If Convert.ToDateTime(dtphoraextra.Value.ToString("HH:mm:ss")) < Convert.ToDateTime(lblingresov.Text) Then
+                        lblsegundos.Text = (Convert.ToDateTime(lblingresov.Text) - Convert.ToDateTime(dtphoraextra.Value.ToString("HH:mm:ss"))).TotalSeconds.ToString()
                     Else
                         lblsegundos.Text = "0"
                     End If
@@ -142,8 +142,10 @@ Public Class formhoraextra
                     colrealmarc = "ingresoreal"
                     fechaconc = Convert.ToDateTime("1900/01/01 " & dtphoraextra.Value.ToString("HH:mm:ss")).AddDays(sigdia5).ToString("dd/MM/yyyy HH:mm:ss")
                     horaconv = Convert.ToDateTime("1900/01/01 " & hora).AddDays(sigdia5).ToString("dd/MM/yyyy HH:mm:ss")
-                    If dtphoraextra.Value > Convert.ToDateTime(lblingresov.Text) Then
-                        lblsegundos.Text = (dtphoraextra.Value - Convert.ToDateTime(lblingresov.Text)).TotalSeconds.ToString()
+                    If Convert.ToDateTime(dtphoraextra.Value.ToString("HH:mm:ss")) < Convert.ToDateTime(lblingresov.Text) Then
+                        lblsegundos.Text = (Convert.ToDateTime(lblingresov.Text) - Convert.ToDateTime(dtphoraextra.Value.ToString("HH:mm:ss"))).TotalSeconds.ToString()
+                    Else
+                        lblsegundos.Text = "0"
                     End If
                     ' indx selects the second set of attendance columns for the "2" variants. The
                     ' first set uses "1".
@@ -238,8 +240,9 @@ Public Class formhoraextra
     End Sub
 
     ''' <summary>
-    ''' Index 0 is treated as entry and index 1 as exit. Both times are reformatted to HH:mm:ss so
-    ''' they fall on the same date and only the time of day is compared.
+    ''' Index 0 is treated as entry and index 1 as exit; any other type counts no seconds. Both
+    ''' times are reformatted to HH:mm:ss so they fall on the same date and only the time of day is
+    ''' compared.
     ''' </summary>
     Private Sub dtphoraextra_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtphoraextra.ValueChanged
 
@@ -262,6 +265,8 @@ Public Class formhoraextra
                 Else
                     lblsegundos.Text = "0"
                 End If
+            Else
+                lblsegundos.Text = "0"
             End If
         End If
     End Sub
@@ -286,6 +291,8 @@ Public Class formhoraextra
                 Else
                     lblsegundos.Text = "0"
                 End If
+            Else
+                lblsegundos.Text = "0"
             End If
         End If
     End Sub

@@ -261,6 +261,10 @@ Public Class preview
                     hora = Convert.ToDateTime(dgvpreview.Rows(i).Cells("Jornada Real Laborada").Value)
                     hora0 = Convert.ToDateTime("00:00:00")
                     tot_real = tot_real + DateDiff(DateInterval.Second, hora0, hora)
+                Else
+                    ' With no real worked time the counted day starts from zero, not from the
+                    ' scheduled time read above or the previous row.
+                    hora = Convert.ToDateTime("00:00:00")
                 End If
 
                 ' Unless the cell reads "Descanso", the counted day is the time parsed above plus
@@ -1303,7 +1307,7 @@ Public Class preview
         Dim mint9 As Integer
         Dim mint10 As Integer
 
-        consully += "&f1=" + f1.ToString("dd/MM/yyyy") + "&f2=" + f2.ToString("dd/MM/yyyy") + "&f1a=" + f1a + "&f2a=" + f2a
+        consully += "&f1=" + f1.ToString("dd/MM/yyyy") + "&f2=" + f2.ToString("dd/MM/yyyy") + "&f1a=" + f1a.ToString("dd/MM/yyyy") + "&f2a=" + f2a.ToString("dd/MM/yyyy")
         consully += "&usu=" + enrollnumber
         cantfilas = llenardatagrid2(dgvpreview, creardatatablews(consully))
 

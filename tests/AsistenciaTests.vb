@@ -346,22 +346,64 @@ Public Class AsistenciaTests
         Detalle(Fila(Reporte(0), "Fecha", "10/05/2024"), 10, Sub(p) Assert.Contains("Permiso verbal", String.Join(" ", p.dgvpreview.Rows.Cast(Of DataGridViewRow).SelectMany(Function(x) x.Cells.Cast(Of DataGridViewCell).Select(Function(c) Convert.ToString(c.Value))))))
     End Sub
 
-    <Fact>
-    Public Sub MarcacionesEnBrutoAbrenElEditorDeHorasExtra()
+    ''' <summary>Lists the worker's raw punches of desde..hasta (Bruto tab, kind tipo).</summary>
+    Private Shared Function Bruto(ByVal desde As Date, ByVal hasta As Date, ByVal tipo As Integer) As DataGridView
         Dim f = Abrir(0)
         f.TabControl1.SelectedIndex = 1
         f.chkrangos.Checked = True
-        f.DateTimePicker3.Value = New Date(2024, 5, 6)
-        f.DateTimePicker2.Value = New Date(2024, 5, 10)
+        f.DateTimePicker3.Value = desde
+        f.DateTimePicker2.Value = hasta
         f.cbotrabajador.Text = enroll & "-" & nombre
-        f.cbotipreportebruto.SelectedIndex = 0
+        f.cbotipreportebruto.SelectedIndex = tipo
         Clic(f, "btndatabt_Click")
-        Dim g = f.DataGridView1
-        Assert.Equal(Marcas.Select(Function(m) m.Substring(11)).ToArray(), g.Rows.Cast(Of DataGridViewRow).Select(Function(x) Texto(x, "Hora")).ToArray())
-        Dim r = g.Rows.Cast(Of DataGridViewRow).First(Function(x) Texto(x, "Hora") = "12:30:00")
+        Return f.DataGridView1
+    End Function
+
+    ''' <summary>Double-clicks the Tip.Reg cell of the punch at hora and runs accion on the overtime
+    ''' editor; the closed editor is disposed here, as Mono fails when its finalizer runs at exit.</summary>
+    Private Shared Sub Editor(ByVal g As DataGridView, ByVal hora As String, ByVal accion As Action(Of formhoraextra))
+        Dim r = g.Rows.Cast(Of DataGridViewRow).First(Function(x) Texto(x, "Hora") = hora)
+        Dim editor As formhoraextra = Nothing
         g.CurrentCell = r.Cells("Tip.Reg")
-        EnDialogo(Of formhoraextra)(Sub() Invocar(f, "DataGridView1_CellDoubleClick", g, New DataGridViewCellEventArgs(r.Cells("Tip.Reg").ColumnIndex, r.Index)),
-                                    Sub(d) Assert.Equal(enroll, d.enrollnumber))
+        EnDialogo(Of formhoraextra)(Sub() Invocar(Principal(), "DataGridView1_CellDoubleClick", g, New DataGridViewCellEventArgs(r.Cells("Tip.Reg").ColumnIndex, r.Index)),
+                                    Sub(d)
+                                        editor = d
+                                        accion(d)
+                                    End Sub)
+        editor.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub MarcacionesEnBrutoAbrenElEditorDeHorasExtra()
+        Dim g = Bruto(New Date(2024, 5, 6), New Date(2024, 5, 10), 0)
+        Assert.Equal(Marcas.Select(Function(m) m.Substring(11)).ToArray(), g.Rows.Cast(Of DataGridViewRow).Select(Function(x) Texto(x, "Hora")).ToArray())
+        Editor(g, "12:30:00", Sub(d) Assert.Equal(enroll, d.enrollnumber))
+    End Sub
+
+    <Fact>
+    Public Sub ElEditorDeHorasExtraSoloCuentaLaEntradaAnticipada()
+        ' A day of June with the shift and two entry punches; the second one (08:05) opens the editor.
+        ejecutarcomandows("jornadaxusuario.addjorxus&val1=" & codjor & "&val2=" & enroll & "&val3=04/06/2024")
+        For Each m In {"08:00:00", "08:05:00"}
+            ejecutarcomandows("asistencia.addasist&val1=1&val2=" & enroll & "&val3=" & Uri.EscapeDataString(nombre) & "&val4=04/06/2024 " & m)
+        Next
+        Dim g = Bruto(New Date(2024, 6, 4), New Date(2024, 6, 4), 0)
+        ' Picks the types in order, the time after the first one, and saves.
+        Dim editar = Sub(hora As String, tipos As String())
+                         Editor(g, "08:05:00", Sub(d)
+                                                   d.cmbtipjornada.SelectedIndex = d.cmbtipjornada.FindStringExact(tipos(0))
+                                                   d.dtphoraextra.Value = Today.Add(TimeSpan.Parse(hora))
+                                                   If tipos.Length > 1 Then d.cmbtipjornada.SelectedIndex = d.cmbtipjornada.FindStringExact(tipos(1))
+                                                   Clic(d, "btnguardar_Click")
+                                               End Sub)
+                     End Sub
+        Dim extra = Function() creardatatablews("tiempoextra.lstte&val1=[ermnum." & enroll & "&val2=[fecrsub1.04/06/2024&val3=[fecrsub2.04/06/2024").Rows.Cast(Of DataRow).Select(Function(x) x("segundosextras").ToString).ToArray()
+        editar("18:30", {"Salida", "Inicio_refrigerio"})
+        Assert.Empty(extra())
+        editar("08:30", {"Ingreso2"})
+        Assert.Empty(extra())
+        editar("07:45", {"Ingreso"})
+        Assert.Equal({"900"}, extra())
     End Sub
 
     <Fact>
@@ -370,13 +412,7 @@ Public Class AsistenciaTests
         f.cbomes.SelectedIndex = 4
         f.txtanio.Text = "2024"
         Clic(f, "btnprocesar_Click")
-        f.TabControl1.SelectedIndex = 1
-        f.chkrangos.Checked = True
-        f.DateTimePicker3.Value = New Date(2024, 5, 1)
-        f.DateTimePicker2.Value = New Date(2024, 5, 31)
-        f.cbotrabajador.Text = enroll & "-" & nombre
-        f.cbotipreportebruto.SelectedIndex = 1
-        Clic(f, "btndatabt_Click")
+        Bruto(New Date(2024, 5, 1), New Date(2024, 5, 31), 1)
         Assert.Equal(Marcas.Length, f.DataGridView1.Rows.Count)
         Assert.Equal({"¿Confirma que desea procesar la informacion?", "Registros procesados"}, Mensajes.ToArray())
     End Sub

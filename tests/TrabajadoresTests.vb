@@ -54,6 +54,10 @@ Public Class TrabajadoresTests
         Assert.Equal("1 - Masculino", r.Cells("Sexo").Value)
         Assert.Equal("", Convert.ToString(r.Cells("Observaciones").Value))
         Assert.Equal({"No ha seleccionado un opcion"}, Mensajes.ToArray())
+        ' Sorting keeps the birth date and marks no contract about to end for a worker without one.
+        f.DataGridView1.Sort(f.DataGridView1.Columns("Nombre"), System.ComponentModel.ListSortDirection.Descending)
+        r = f.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(x) Convert.ToString(x.Cells("Nombre").Value) = t(2))
+        Assert.Equal({"15/05/1990", ""}, {Convert.ToString(r.Cells("Fecha Nac.").Value), Convert.ToString(r.Cells("Observaciones").Value)})
     End Sub
 
     ''' <summary>Picks the company, site and area of Lugares in the add-worker panel.</summary>
