@@ -147,18 +147,8 @@ Partial Public Class RTEvents
                 If DataGridView1.Columns.Contains("Fecha Nac.2") Then If row.Cells("Fecha Nac.2").Value <> "" Then row.Cells("Fecha Nac.").Value = row.Cells("Fecha Nac.2").Value
                 If DataGridView1.Columns.Contains("asigfam") Then If row.Cells("asigfam").Value <> "" AndAlso row.Cells("asigfam").Value = 1 Then row.Cells("Asig.Fam.").Value = True
 
-                ' The end-date colouring of the listing is applied again: red once the end date
-                ' has passed, orange when fewer than 6 days are left.
-                If DataGridView1.Columns.Contains("Fecha Cese2") AndAlso row.Cells("Fecha Cese2").Value <> "" Then
-                    Dim fechacese As Date = Date.ParseExact(row.Cells("Fecha Cese2").Value, "dd/MM/yyyy", Nothing)
-                    If Date.Now > fechacese Then
-                        row.Cells("Observaciones").Value = "| El contrato ha vencido"
-                        row.DefaultCellStyle.BackColor = Color.Red
-                    ElseIf DateDiff(DateInterval.Day, Date.Now, fechacese) < 6 Then
-                        row.DefaultCellStyle.BackColor = Color.Orange
-                        row.Cells("Observaciones").Value = "| El contrato esta por vencer"
-                    End If
-                End If
+                ' The end-date colouring of the listing is applied again.
+                marcarvencimiento(row)
                 If Not row.Cells("Id Trabajador").Value Is Nothing AndAlso Not row.Cells("Id Trabajador").Value.ToString = "" Then
                     ' Huella shows SI when reading <id> returns any text, and NO when it
                     ' returns nothing.

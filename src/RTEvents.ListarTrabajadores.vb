@@ -81,29 +81,36 @@ Partial Public Class RTEvents
             ' colour is never overwritten.
             If chkallgrid.Checked = False Then
                 'validacion de fecha cese
-                If DataGridView1.Columns.Contains("Fecha Cese2") Then
-                    If DataGridView1.Rows(i).Cells("Fecha Cese2").Value <> "" Then
-                        ' The end date must be in day/month/four-digit-year text form; any other
-                        ' form throws FormatException.
-                        Dim fechacese As Date = Date.ParseExact(DataGridView1.Rows(i).Cells("Fecha Cese2").Value, "dd/MM/yyyy", Nothing)
-                        ' Date.Now carries the time of day while the parsed date is midnight, so a
-                        ' contract counts as ended from the start of its end day.
-                        If Date.Now > fechacese Then
-                            DataGridView1.Rows(i).Cells("Observaciones").Value = "| El contrato ha vencido"
-                            DataGridView1.Rows(i).DefaultCellStyle.BackColor = Color.Red
-                        Else
-                            Dim dias As Long = DateDiff(DateInterval.Day, Date.Now, fechacese)
-                            ' Fewer than 6 days left turns the row orange, e.g. dias of 3 is
-                            ' flagged but dias of 10 is not.
-                            If dias < 6 Then
-                                DataGridView1.Rows(i).DefaultCellStyle.BackColor = Color.Orange
-                                DataGridView1.Rows(i).Cells("Observaciones").Value = "| El contrato esta por vencer"
-                            End If
-                        End If
+                marcarvencimiento(DataGridView1.Rows(i))
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Marks a worker row by its contract end date, in the listing and again after a sort.
+    ''' </summary>
+    Private Sub marcarvencimiento(ByVal fila As DataGridViewRow)
+        If DataGridView1.Columns.Contains("Fecha Cese2") Then
+            If fila.Cells("Fecha Cese2").Value <> "" Then
+                ' The end date must be in day/month/four-digit-year text form; any other
+                ' form throws FormatException.
+                Dim fechacese As Date = Date.ParseExact(fila.Cells("Fecha Cese2").Value, "dd/MM/yyyy", Nothing)
+                ' Date.Now carries the time of day while the parsed date is midnight, so a
+                ' contract counts as ended from the start of its end day.
+                If Date.Now > fechacese Then
+                    fila.Cells("Observaciones").Value = "| El contrato ha vencido"
+                    fila.DefaultCellStyle.BackColor = Color.Red
+                Else
+                    Dim dias As Long = DateDiff(DateInterval.Day, Date.Now, fechacese)
+                    ' Fewer than 6 days left turns the row orange, e.g. dias of 3 is
+                    ' flagged but dias of 10 is not.
+                    If dias < 6 Then
+                        fila.DefaultCellStyle.BackColor = Color.Orange
+                        fila.Cells("Observaciones").Value = "| El contrato esta por vencer"
                     End If
                 End If
             End If
-        Next
+        End If
     End Sub
 
     Public Sub listarusubd()

@@ -412,8 +412,7 @@ Public Class AsistenciaTests
         f.cbomes.SelectedIndex = 4
         f.txtanio.Text = "2024"
         Clic(f, "btnprocesar_Click")
-        Bruto(New Date(2024, 5, 1), New Date(2024, 5, 31), 1)
-        Assert.Equal(Marcas.Length, f.DataGridView1.Rows.Count)
+        Assert.Equal(Marcas.Length, Bruto(New Date(2024, 5, 1), New Date(2024, 5, 31), 1).Rows.Count)
         Assert.Equal({"¿Confirma que desea procesar la informacion?", "Registros procesados"}, Mensajes.ToArray())
     End Sub
 
